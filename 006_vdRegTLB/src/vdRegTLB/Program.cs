@@ -8,12 +8,12 @@ namespace vdRegTLB
     {
         /// <summary>
         /// Returns this executable's folder with a trailing separator. CodeBase is a file URI, so
-        /// it goes through Uri.LocalPath to become a plain local path before GetFullPath.
+        /// it goes through Uri.LocalPath to become a plain local path before its folder is taken.
         /// </summary>
         static string getApplicationDir()
         {
-            System.Uri u = new System.Uri(System.IO.Path.GetDirectoryName(typeof(Program).Assembly.GetName().CodeBase) + "\\");
-            return System.IO.Path.GetFullPath(u.LocalPath);
+            System.Uri u = new System.Uri(typeof(Program).Assembly.GetName().CodeBase);
+            return System.IO.Path.GetDirectoryName(System.IO.Path.GetFullPath(u.LocalPath)) + System.IO.Path.DirectorySeparatorChar;
         }
 
         /// <summary>
