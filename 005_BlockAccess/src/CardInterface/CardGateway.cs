@@ -151,7 +151,7 @@ namespace CardInterface
 				StatusReporting.StatusLog.RecordStatus(ErrorCode.ErrorCode.OutOfRange);
 				return 2L;
 			}
-			if (0L != CardGateway.accessor.ReadBlocks(handle, offset, buffer))
+			if (0L != CardGateway.accessor.WriteBlocks(handle, offset, buffer))
 			{
 				return 1L;
 			}
@@ -165,7 +165,7 @@ namespace CardInterface
 				StatusReporting.StatusLog.RecordStatus(ErrorCode.ErrorCode.OutOfRange);
 				return 2L;
 			}
-			if (0L != CardGateway.accessor.WriteBlocks(handle, offset, buffer))
+			if (0L != CardGateway.accessor.ReadBlocks(handle, offset, buffer))
 			{
 				return 1L;
 			}

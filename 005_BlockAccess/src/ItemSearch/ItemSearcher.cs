@@ -12,7 +12,7 @@ namespace ItemSearch
 
 		public long SearchItems(uint p, uint q, out long[] r)
 		{
-			string text2 = string.Format(e9o1URJrUckWOEdxvGh.IntegrityChecker.eTHtDtJ5F(104), (object)p, (object)q);
+			string text2 = string.Format(e9o1URJrUckWOEdxvGh.IntegrityChecker.GetString(104), (object)p, (object)q);
 			Guid zero = NativeMethods.HidGuid();
 			IntPtr intPtr = NativeMethods.SetupDiGetClassDevs(ref zero, null, IntPtr.Zero, 18U);
 			long result;
@@ -144,7 +144,7 @@ namespace ItemSearch
 			return null;
 		}
 
-		public long SetMode(long p, ejpcxDNVvvZes47sBM.AccessMode mode)
+		public long SetMode(long p, SessionModes.AccessMode mode)
 		{
 			eoytgT6A5rfd1XFETt.ItemEntry entry = this.FindItem(p);
 			if (entry == null)
@@ -155,7 +155,7 @@ namespace ItemSearch
 			return 0L;
 		}
 
-		public long CheckLimit(long p, ejpcxDNVvvZes47sBM.AccessMode q)
+		public long CheckLimit(long p, SessionModes.AccessMode q)
 		{
 			eoytgT6A5rfd1XFETt.ItemEntry entry = this.FindItem(p);
 			if (entry == null)

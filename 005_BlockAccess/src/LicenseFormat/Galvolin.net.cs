@@ -11,7 +11,7 @@ using global::StatusReporting;
 using global::RecordFormat;
 using global::LicenseFormat;
 using global::Galvolin.Net.Utility;
-using global::ecanEI51EMRHHLmaRR;
+using global::CardInterface;
 using global::eyhmLkcEO3QnRHLatN;
 using global::e9o1URJrUckWOEdxvGh;
 namespace LicenseFormat
@@ -95,7 +95,7 @@ namespace LicenseFormat
 			offset += 4;
 			ByteHelper.CopyRange(this.reservedBytes, 0L, data, offset, this.reservedBytes.Length);
 			offset += this.reservedBytes.Length;
-			ushort expected = Checksum.Compute(Checksum.ChecksumAlgorithm.Crc16, data, offset);
+			uint expected = Checksum.Compute(Checksum.ChecksumAlgorithm.Crc16, data, offset);
 			this.checksum = BitConverter.ToUInt32(data, offset);
 			offset += 4;
 			if ((uint)expected != this.checksum)

@@ -1,4 +1,5 @@
 using System;
+using System.Text;
 
 namespace RecordFormat
 {
@@ -44,6 +45,25 @@ namespace RecordFormat
 
 		private uint checksum;
 
+		public PackedRecord(byte cardType, string productKey, byte[] secret, byte[] appId, byte[] keyData, string licenseName)
+		{
+			this.signature = Magic;
+			this.sequence = cardType;
+			this.blockA = new VariantBuffers.VariantBuffer(Encoding.ASCII.GetBytes(productKey), 32).GetBytes();
+			this.blockB = new VariantBuffers.VariantBuffer(secret, 16).GetBytes();
+			this.blockC = new VariantBuffers.VariantBuffer(appId, 32).GetBytes();
+			this.prefix = new byte[32];
+			this.dataBlock = new VariantBuffers.VariantBuffer(keyData, 128).GetBytes();
+			this.suffix = new VariantBuffers.VariantBuffer(Encoding.ASCII.GetBytes(licenseName), 32).GetBytes();
+			this.padding = new byte[8];
+			this.footer = new byte[8];
+			this.extraBlockA = new byte[16];
+			this.extraBlockB = new byte[16];
+			this.tail = new byte[16];
+			this.reservedA = 65535U;
+			this.reservedB = 65535U;
+		}
+
 		public byte[] Serialize()
 		{
 			int num = 0;
@@ -87,7 +107,7 @@ namespace RecordFormat
 			num += 4;
 			Array.Copy(this.tail, 0L, array, num, this.tail.Length);
 			num += this.tail.Length;
-			this.checksum = eyhmLkcEO3QnRHLatN.Checksum.eEYvCHxGa(eyhmLkcEO3QnRHLatN.Checksum.ChecksumAlgorithm.Crc32, array, num);
+			this.checksum = eyhmLkcEO3QnRHLatN.Checksum.Compute(eyhmLkcEO3QnRHLatN.Checksum.ChecksumAlgorithm.Crc32, array, num);
 			Array.Copy(BitConverter.GetBytes(this.checksum), 0L, array, num, 4L);
 			num += 4;
 			Array.Resize<byte>(ref array, num);

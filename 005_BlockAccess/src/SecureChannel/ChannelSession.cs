@@ -72,7 +72,7 @@ namespace SecureChannel
 
             byte[] token = new byte[KeyGuard.TokenSize];
 
-            long result = SealWithDefaultKey(handle, eLgf32u0TYeGlMIuva.CipherMode.Authenticate, 0, 0, challenge, response);
+            long result = SealWithDefaultKey(handle, Commands.CipherMode.Authenticate, 0, 0, challenge, response);
 
             if (result != 0)
             {
@@ -101,7 +101,7 @@ namespace SecureChannel
                 return 1;
             }
 
-            long result = SealPayload(handle, eLgf32u0TYeGlMIuva.CipherMode.ReadToken, 0, 0, null, token);
+            long result = SealPayload(handle, Commands.CipherMode.ReadToken, 0, 0, null, token);
 
             return result;
         }
@@ -112,7 +112,7 @@ namespace SecureChannel
 
             byte[] info = new byte[16];
 
-            result = SealPayload(handle, eLgf32u0TYeGlMIuva.CipherMode.ReadBounds, 0, 0, null, info);
+            result = SealPayload(handle, Commands.CipherMode.ReadBounds, 0, 0, null, info);
 
             if (result != 0)
             {
@@ -139,17 +139,17 @@ namespace SecureChannel
             return 0;
         }
 
-        internal long ReadEntry(long handle, ejpcxDNVvvZes47sBM.AccessMode mode)
+        internal long ReadEntry(long handle, SessionModes.AccessMode mode)
         {
             return engine.SetMode(handle, mode);
         }
 
-        internal long WriteEntry(long handle, ejpcxDNVvvZes47sBM.AccessMode mode)
+        internal long WriteEntry(long handle, SessionModes.AccessMode mode)
         {
             return engine.CheckLimit(handle, mode);
         }
 
-        public long SealPayload(long handle, eLgf32u0TYeGlMIuva.CipherMode mode, byte first, byte second, byte[] input, byte[] output)
+        public long SealPayload(long handle, Commands.CipherMode mode, byte first, byte second, byte[] input, byte[] output)
         {
             byte[] key = engine.GetData(handle);
 
@@ -165,7 +165,7 @@ namespace SecureChannel
             return SendCommand(handle, mode, salt, first, second, input, output, key);
         }
 
-        public long SealWithDefaultKey(long handle, eLgf32u0TYeGlMIuva.CipherMode mode, byte first, byte second, byte[] input, byte[] output)
+        public long SealWithDefaultKey(long handle, Commands.CipherMode mode, byte first, byte second, byte[] input, byte[] output)
         {
             byte[] key = {
                  0x00,0x00,0x00,0x00,0x00,
@@ -179,7 +179,7 @@ namespace SecureChannel
             return SendCommand(handle, mode, salt, first, second, input, output, key);
         }
 
-        private long SendCommand(long handle, eLgf32u0TYeGlMIuva.CipherMode mode, byte salt, byte first, byte second, byte[] input, byte[] output, byte[] key)
+        private long SendCommand(long handle, Commands.CipherMode mode, byte salt, byte first, byte second, byte[] input, byte[] output, byte[] key)
         {
             short outputLength = 0;
 

@@ -46,7 +46,7 @@ namespace SecureEnvelopes
 			Array.Copy(array2, 0L, array, (long)num, (long)array2.Length);
 			array[525] = this.nonce[0];
 			array[526] = this.nonce[1];
-			short num2 = (short)eyhmLkcEO3QnRHLatN.Checksum.eEYvCHxGa(eyhmLkcEO3QnRHLatN.Checksum.ChecksumAlgorithm.Crc32, array, array.Length - 2);
+			short num2 = (short)eyhmLkcEO3QnRHLatN.Checksum.Compute(eyhmLkcEO3QnRHLatN.Checksum.ChecksumAlgorithm.Crc32, array, array.Length - 2);
 			this.checksumBytes[0] = ByteHelper.HighByte(num2);
 			this.checksumBytes[1] = ByteHelper.LowByte(num2);
 			array[527] = this.checksumBytes[0];
