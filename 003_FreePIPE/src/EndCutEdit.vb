@@ -130,7 +130,7 @@ Public Class EndCutEdit
         NowShape.Bevel = MyBevelPanel.NowBevel
     End Sub
 
-    Private Sub MyBevelPanel_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MyBevelPanel_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBevelPanel.Load
 
     End Sub
 End Class

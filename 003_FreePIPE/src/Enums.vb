@@ -82,3 +82,12 @@ Public Enum DirectorType
     ToStart = 1
     ToEnd = 2
 End Enum
+''' <summary>
+''' Language-file group numbers (the first number of a "group.dialog.control" key).
+''' </summary>
+Public Enum GCLanguage
+    Window = 2
+End Enum
+Public Enum Language
+    Dialogs = 7
+End Enum

@@ -51,7 +51,7 @@ Public Class FlowerEdit
         Call ShowProperty(False)
         Me.TabControlBox.SelectedIndex = 1
         ' The document is emptied first so that entities from an earlier draw do not stay behind.
-        DrawBox.BaseControl.ActiveDocument.New()
+        DrawBox.BaseControl.ActiveDocument.[New]()
         For Each plin As xPolyline In NowShape.Shapes
             plin.DrawMe(DrawBox)
         Next plin
@@ -158,7 +158,7 @@ Public Class FlowerEdit
             Next
             ' The opened drawing is cleared once its entities are copied, so the preview later
             ' shows only the converted outlines.
-            DrawBox.BaseControl.ActiveDocument.New()
+            DrawBox.BaseControl.ActiveDocument.[New]()
 
             GetPolylineByFile.Clear()
             NexLst.Clear()
@@ -255,7 +255,7 @@ Public Class FlowerEdit
         End If
 
         Me.TabControlBox.SelectedIndex = 1
-        DrawBox.BaseControl.ActiveDocument.New()
+        DrawBox.BaseControl.ActiveDocument.[New]()
         For Each plin As xPolyline In NowShape.Shapes
             plin.DrawMe(Me.DrawBox)
         Next

@@ -218,7 +218,7 @@ Public Class GcodeDialogSetting
             Filename = General.GetPath() + "\GcodeDialogSetting.ini"
             If File.Exists(Filename) Then
                 AllLinesString = General.ReadFile(Filename)
-                If AllLinesString.Count >= 8 Then
+                If AllLinesString.Count >= 9 Then
                     LeadInONOFFByStr = AllLinesString(0)
                     LeadInLen = Val(AllLinesString(1))
                     LeadOutONOFFByStr = AllLinesString(2)

@@ -8,23 +8,23 @@ Module Graphic
         ' The result lies in 0..2π, and exactly 2π is kept. 7 gives 0.717 and -1 gives 5.283.
         Set0toPi2 = Rot
 
-        Do While (Set0toPi2 > 2 * VectorDraw.Geometry.Math.Pi)
-            Set0toPi2 = Set0toPi2 - 2 * VectorDraw.Geometry.Math.Pi
+        Do While (Set0toPi2 > 2 * Math.PI)
+            Set0toPi2 = Set0toPi2 - 2 * Math.PI
         Loop
 
         Do While (Set0toPi2 < 0)
-            Set0toPi2 = Set0toPi2 + 2 * VectorDraw.Geometry.Math.Pi
+            Set0toPi2 = Set0toPi2 + 2 * Math.PI
         Loop
     End Function
     Public Function SetAngtoPi2(ByVal Ang As Double) As Double
         Try
             ' The 1e-15 slack leaves values that pass 2π or 0 only by rounding unchanged.
-            Do While (Ang > 2 * VectorDraw.Geometry.Math.Pi + 0.000000000000001)
-                Ang = Ang - 2 * VectorDraw.Geometry.Math.Pi
+            Do While (Ang > 2 * Math.PI + 0.000000000000001)
+                Ang = Ang - 2 * Math.PI
             Loop
 
             Do While (Ang < -0.000000000000001)
-                Ang = Ang + 2 * VectorDraw.Geometry.Math.Pi
+                Ang = Ang + 2 * Math.PI
             Loop
         Catch ex As Exception
         End Try
@@ -39,14 +39,14 @@ Module Graphic
     '        of the angle 
     ' Td : Tan(theta),be used to know the curve dir
     '----------------------------------------------------------------------------
-    Public Function PPTdAndApointToAng(ByVal Sp As VectorDraw.Geometry.xPoint,
-                                        ByVal Ep As VectorDraw.Geometry.xPoint,
+    Public Function PPTdAndApointToAng(ByVal Sp As xPoint,
+                                        ByVal Ep As xPoint,
                                         ByVal Td As Double,
-                                        ByVal Ap As VectorDraw.Geometry.xPoint) As Double
+                                        ByVal Ap As xPoint) As Double
         ' Returns the direction of travel at Ap: the chord angle when Td is 0, otherwise the
         ' radius angle turned a quarter turn. The result is not normalised and may fall outside
         ' 0..2π.
-        Dim Cp As VectorDraw.Geometry.xPoint
+        Dim Cp As xPoint
         Dim dblAng As Double
 
         If (Td = 0.0) Then
@@ -69,9 +69,9 @@ Module Graphic
                 ' With Td > 0 the arc lies right of Sp→Ep and is travelled counterclockwise about
                 ' its centre, so the tangent is the radius angle plus π/2; negative Td travels
                 ' clockwise.
-                dblAng = dblAng + VectorDraw.Geometry.Math.Pi / 2
+                dblAng = dblAng + Math.PI / 2
             Else
-                dblAng = dblAng - VectorDraw.Geometry.Math.Pi / 2
+                dblAng = dblAng - Math.PI / 2
             End If
         End If
         Return dblAng
@@ -82,23 +82,23 @@ Module Graphic
     ' Ep : end point of the arc=
     ' Td : Tan(theta), and theta is the angle of the arc
     '----------------------------------------------------------------------------
-    Public Function PPAndTdToCp(ByVal Sp As VectorDraw.Geometry.xPoint, ByVal Ep As VectorDraw.Geometry.xPoint, ByVal Td As Double) As VectorDraw.Geometry.xPoint
+    Public Function PPAndTdToCp(ByVal Sp As xPoint, ByVal Ep As xPoint, ByVal Td As Double) As xPoint
         ' Td is used like a bulge. Dp is the arc's midpoint, offset from the chord midpoint by
         ' |Td| times half the chord, to the right of Sp→Ep when Td > 0, as in SpandEptoArc. The
         ' centre is where the chord's perpendicular bisector (Dp–Mp) meets the bisector of Sp–Dp.
         ' Sp (0,0), Ep (10,0), Td 1 gives Dp (5,-5) and centre (5,0).
         Dim Aang, rot, D As Double
-        Dim Mp, Dp As VectorDraw.Geometry.xPoint
-        Dim Cp As VectorDraw.Geometry.xPoint
+        Dim Mp, Dp As xPoint
+        Dim Cp As xPoint
 
-        Mp = New VectorDraw.Geometry.xPoint((Sp.X + Ep.X) / 2, (Sp.Y + Ep.Y) / 2, 0)
+        Mp = New xPoint((Sp.X + Ep.X) / 2, (Sp.Y + Ep.Y) / 2, 0)
         D = Sp.Distance(Ep)
         Aang = Sp.GetAngle(Ep)
 
         If (Td > 0.0) Then
-            rot = Aang - VectorDraw.Geometry.Math.Pi / 2
+            rot = Aang - Math.PI / 2
         Else
-            rot = Aang + VectorDraw.Geometry.Math.Pi / 2
+            rot = Aang + Math.PI / 2
         End If
 
 
@@ -107,9 +107,9 @@ Module Graphic
         '
         'then get the point on the line 
         '
-        Dim Lp1, Lp2 As VectorDraw.Geometry.xPoint
-        Lp1 = New VectorDraw.Geometry.xPoint((Sp.X + Dp.X) / 2, (Sp.Y + Dp.Y) / 2, 0)
-        Lp2 = Lp1.Polar(Sp.GetAngle(Dp) + VectorDraw.Geometry.Math.Pi / 2, 10)
+        Dim Lp1, Lp2 As xPoint
+        Lp1 = New xPoint((Sp.X + Dp.X) / 2, (Sp.Y + Dp.Y) / 2, 0)
+        Lp2 = Lp1.Polar(Sp.GetAngle(Dp) + Math.PI / 2, 10)
 
         Cp = Graphic.Inters(Dp, Mp, Lp1, Lp2, True)
         Return Cp
@@ -118,18 +118,18 @@ Module Graphic
     ''' Returns only the arc midpoint Dp computed as in PPAndTdToCp. Sp (0,0), Ep (10,0), Td 0.5
     ''' gives (5,-2.5).
     ''' </summary>
-    Public Function PPAndTdToMidP(ByVal Sp As VectorDraw.Geometry.xPoint, ByVal Ep As VectorDraw.Geometry.xPoint, ByVal Td As Double) As VectorDraw.Geometry.xPoint
+    Public Function PPAndTdToMidP(ByVal Sp As xPoint, ByVal Ep As xPoint, ByVal Td As Double) As xPoint
         Dim Aang, rot, D As Double
-        Dim Mp, Dp As VectorDraw.Geometry.xPoint
+        Dim Mp, Dp As xPoint
 
-        Mp = New VectorDraw.Geometry.xPoint((Sp.X + Ep.X) / 2, (Sp.Y + Ep.Y) / 2, 0)
+        Mp = New xPoint((Sp.X + Ep.X) / 2, (Sp.Y + Ep.Y) / 2, 0)
         D = Sp.Distance(Ep)
         Aang = Sp.GetAngle(Ep)
 
         If (Td > 0.0) Then
-            rot = Aang - VectorDraw.Geometry.Math.Pi / 2
+            rot = Aang - Math.PI / 2
         Else
-            rot = Aang + VectorDraw.Geometry.Math.Pi / 2
+            rot = Aang + Math.PI / 2
         End If
 
 
@@ -140,13 +140,13 @@ Module Graphic
     '----------------------------------------------------------------------------
     'for fast get the vector cj 
     '----------------------------------------------------------------------------
-    Public Function VectorAdd(ByVal p1 As VectorDraw.Geometry.xPoint, ByVal p2 As VectorDraw.Geometry.xPoint) As VectorDraw.Geometry.xPoint
-        Return New VectorDraw.Geometry.xPoint(p1.X + p2.X, p1.Y + p2.Y, 0.0)
+    Public Function VectorAdd(ByVal p1 As xPoint, ByVal p2 As xPoint) As xPoint
+        Return New xPoint(p1.X + p2.X, p1.Y + p2.Y, 0.0)
     End Function
-    Public Function VectorDec(ByVal p1 As VectorDraw.Geometry.xPoint, ByVal p2 As VectorDraw.Geometry.xPoint) As VectorDraw.Geometry.xPoint
-        Return New VectorDraw.Geometry.xPoint(p1.X - p2.X, p1.Y - p2.Y, 0.0)
+    Public Function VectorDec(ByVal p1 As xPoint, ByVal p2 As xPoint) As xPoint
+        Return New xPoint(p1.X - p2.X, p1.Y - p2.Y, 0.0)
     End Function
-    Public Function VectorCJ(ByVal p1 As VectorDraw.Geometry.xPoint, ByVal p2 As VectorDraw.Geometry.xPoint) As Double
+    Public Function VectorCJ(ByVal p1 As xPoint, ByVal p2 As xPoint) As Double
         ' Positive when p2 lies counterclockwise from p1 with Y up; (1,0) and (0,1) give 1.
         Return p1.X * p2.Y - p2.X * p1.Y
     End Function
@@ -157,7 +157,7 @@ Module Graphic
     '          y = [ (x4-x3)(x2-x1)(y4-y3) + (y2-y1)(x4-x3)y1 - (y4-y3)(y2-y1)x3]/[(x4-x3)(y2-y1)-(x2-x1)(y4-y3)]
     'the xy line is 1 ,line out is 2
     'line1 use two or slope
-    Public Function Inters1(ByVal Sp1 As VectorDraw.Geometry.xPoint, ByVal Ep1 As VectorDraw.Geometry.xPoint, ByVal Sp2 As VectorDraw.Geometry.xPoint, ByVal Ep2 As VectorDraw.Geometry.xPoint, Optional ByVal B As Boolean = True) As VectorDraw.Geometry.xPoint
+    Public Function Inters1(ByVal Sp1 As xPoint, ByVal Ep1 As xPoint, ByVal Sp2 As xPoint, ByVal Ep2 As xPoint, Optional ByVal B As Boolean = True) As xPoint
         Dim Ang1, Ang2, K1, K2 As Double
 
 
@@ -168,9 +168,9 @@ Module Graphic
             ' comparison reverses one segment, which changes the sign only for vertical segments,
             ' so it matches two vertical segments drawn in opposite directions.
             If ((Ep1.Y - Sp1.Y) / (Ep1.X - Sp1.X) = (Ep2.Y - Sp2.Y) / (Ep2.X - Sp2.X) Or (Ep1.Y - Sp1.Y) / (Ep1.X - Sp1.X) = (Sp2.Y - Ep2.Y) / (Sp2.X - Ep2.X)) Then
-                Return New VectorDraw.Geometry.xPoint(-1.0E+200, -1.0E+200, 0.0)
+                Return New xPoint(-1.0E+200, -1.0E+200, 0.0)
             End If
-            Dim Sp As VectorDraw.Geometry.xPoint = New VectorDraw.Geometry.xPoint(-1.0E+200, -1.0E+200, 0.0)
+            Dim Sp As xPoint = New xPoint(-1.0E+200, -1.0E+200, 0.0)
             Ang1 = Set0toPi2(Ang1)
             Ang2 = Set0toPi2(Ang2)
 
@@ -178,18 +178,18 @@ Module Graphic
             ' line's slope.
             If Math.Abs(Sp1.X - Ep1.X) < 0.00001 Then
                 K2 = (Ep2.Y - Sp2.Y) / (Ep2.X - Sp2.X)
-                Sp = New VectorDraw.Geometry.xPoint(0, 0, 0)
+                Sp = New xPoint(0, 0, 0)
                 Sp.X = Sp1.X
                 Sp.Y = Sp2.Y + (Sp1.X - Sp2.X) * K2
             ElseIf Math.Abs(Sp2.X - Ep2.X) < 0.00001 Then
                 K1 = (Ep1.Y - Sp1.Y) / (Ep1.X - Sp1.X)
-                Sp = New VectorDraw.Geometry.xPoint(0, 0, 0)
+                Sp = New xPoint(0, 0, 0)
                 Sp.X = Sp2.X
                 Sp.Y = Sp1.Y + (Sp2.X - Sp1.X) * K1
             Else
                 K1 = ((Ep1.Y - Sp1.Y) / (Ep1.X - Sp1.X))
                 K2 = ((Ep2.Y - Sp2.Y) / (Ep2.X - Sp2.X))
-                Sp = New VectorDraw.Geometry.xPoint((Sp2.Y - Sp1.Y + Sp1.X * K1 - Sp2.X * K2) / (K1 - K2), ((Sp2.Y - Sp1.Y + Sp1.X * K1 - Sp2.X * K2) / (K1 - K2) - Sp1.X) * K1 + Sp1.Y, 0.0)
+                Sp = New xPoint((Sp2.Y - Sp1.Y + Sp1.X * K1 - Sp2.X * K2) / (K1 - K2), ((Sp2.Y - Sp1.Y + Sp1.X * K1 - Sp2.X * K2) / (K1 - K2) - Sp1.X) * K1 + Sp1.Y, 0.0)
             End If
 
 
@@ -199,13 +199,13 @@ Module Graphic
                 If Sp.X >= Math.Max(Math.Min(Sp1.X, Ep1.X), Math.Min(Sp2.X, Ep2.X)) - 0.00001 And Sp.X <= Math.Min(Math.Max(Sp1.X, Ep1.X), Math.Max(Sp2.X, Ep2.X)) + 0.00001 And Sp.Y >= Math.Max(Math.Min(Sp1.Y, Ep1.Y), Math.Min(Sp2.Y, Ep2.Y)) - 0.00001 And Sp.Y <= Math.Min(Math.Max(Sp1.Y, Ep1.Y), Math.Max(Sp2.Y, Ep2.Y)) + 0.00001 Then
                     Return Sp
                 Else
-                    Return New VectorDraw.Geometry.xPoint(-1.0E+200, -1.0E+200, 0.0)
+                    Return New xPoint(-1.0E+200, -1.0E+200, 0.0)
                 End If
             End If
             Return Sp
 
         Catch ex As Exception
-            Return New VectorDraw.Geometry.xPoint(-1.0E+200, -1.0E+200, 0.0)
+            Return New xPoint(-1.0E+200, -1.0E+200, 0.0)
         End Try
 
     End Function
@@ -215,12 +215,12 @@ Module Graphic
     '          x = [(x4-x3)(x2-x1)(y4-y3) + (y2-y1)(x4-x3)y1 - (y4-y3)(y2-y1)x3]/[(x4-x3)(y2-y1)-(x2-x1)(y4-y3)]
     '          y = [(y4-y3)(y2-y1)(x4-x3) + (x2-x1)(y4-y3)x1 - (x4-x3)(x2-x1)y3]/[(y4-y3)(x2-x1)-(y2-y1)(x4-x3)]
     '----------------------------------------------------------------------------
-    Public Function Inters(ByVal Sp1 As VectorDraw.Geometry.xPoint, ByVal Ep1 As VectorDraw.Geometry.xPoint, ByVal Sp2 As VectorDraw.Geometry.xPoint, ByVal Ep2 As VectorDraw.Geometry.xPoint, Optional ByVal B As Boolean = True) As VectorDraw.Geometry.xPoint
+    Public Function Inters(ByVal Sp1 As xPoint, ByVal Ep1 As xPoint, ByVal Sp2 As xPoint, ByVal Ep2 As xPoint, Optional ByVal B As Boolean = True) As xPoint
         ' Div is the cross product of the two directions. Zero means parallel or coincident lines,
         ' and Ip1 keeps the -1E+200 sentinel that callers test with > -1E+200. (0,0)-(10,10) with
         ' (0,10)-(10,0) gives Div 200 and the point (5,5).
         Dim Div As Double
-        Dim Ip1 As VectorDraw.Geometry.xPoint = New VectorDraw.Geometry.xPoint(-1.0E+200, -1.0E+200, 0.0)
+        Dim Ip1 As xPoint = New xPoint(-1.0E+200, -1.0E+200, 0.0)
 
         Try
             Div = (Ep1.Y - Sp1.Y) * (Ep2.X - Sp2.X) - (Ep2.Y - Sp2.Y) * (Ep1.X - Sp1.X)
@@ -250,13 +250,13 @@ Module Graphic
                 If B Then
 
                     If Not (Ip1.X >= Math.Max(Math.Min(Sp1.X, Ep1.X), Math.Min(Sp2.X, Ep2.X)) And Ip1.X <= Math.Min(Math.Max(Sp1.X, Ep1.X), Math.Max(Sp2.X, Ep2.X)) And Ip1.Y >= Math.Max(Math.Min(Sp1.Y, Ep1.Y), Math.Min(Sp2.Y, Ep2.Y)) And Ip1.Y <= Math.Min(Math.Max(Sp1.Y, Ep1.Y), Math.Max(Sp2.Y, Ep2.Y))) Then
-                        Ip1 = New VectorDraw.Geometry.xPoint(-1.0E+200, -1.0E+200, 0.0)
+                        Ip1 = New xPoint(-1.0E+200, -1.0E+200, 0.0)
                     End If
                 End If
             End If
 
         Catch ex As Exception
-            Ip1 = New VectorDraw.Geometry.xPoint(-1.0E+200, -1.0E+200, 0.0)
+            Ip1 = New xPoint(-1.0E+200, -1.0E+200, 0.0)
         End Try
 
 
@@ -267,19 +267,19 @@ Module Graphic
     '----------------------------------------------------------------------------
     ' get the maxpoint and min point of the points array
     '----------------------------------------------------------------------------
-    Public Sub PsToMaxpMinp(ByRef Inps As ArrayList, ByRef Maxp As VectorDraw.Geometry.xPoint, ByRef Minp As VectorDraw.Geometry.xPoint)
+    Public Sub PsToMaxpMinp(ByRef Inps As ArrayList, ByRef Maxp As xPoint, ByRef Minp As xPoint)
         Dim i As Int64
-        Dim p As VectorDraw.Geometry.xPoint
+        Dim p As xPoint
 
         Try
             ' An empty list throws here. The exception is swallowed and Maxp, Minp keep whatever
             ' the caller passed. Only X and Y are considered.
-            Maxp = New VectorDraw.Geometry.xPoint(CType(Inps.Item(0), VectorDraw.Geometry.xPoint))
-            Minp = New VectorDraw.Geometry.xPoint(CType(Inps.Item(0), VectorDraw.Geometry.xPoint))
+            Maxp = New xPoint(CType(Inps.Item(0), xPoint))
+            Minp = New xPoint(CType(Inps.Item(0), xPoint))
 
             If Inps.Count > 1 Then
                 For i = 1 To Inps.Count - 1
-                    p = CType(Inps.Item(i), VectorDraw.Geometry.xPoint)
+                    p = CType(Inps.Item(i), xPoint)
 
                     Minp.X = Math.Min(Minp.X, p.X)
                     Minp.Y = Math.Min(Minp.Y, p.Y)
@@ -299,45 +299,45 @@ Module Graphic
     ' mp: mid point
     ' ep: end point
     '----------------------------------------------------------------------------
-    Public Function PpptoCenter(ByVal Sp As VectorDraw.Geometry.xPoint, ByVal Mp As VectorDraw.Geometry.xPoint, ByVal Ep As VectorDraw.Geometry.xPoint) As VectorDraw.Geometry.xPoint
+    Public Function PpptoCenter(ByVal Sp As xPoint, ByVal Mp As xPoint, ByVal Ep As xPoint) As xPoint
         ' Centre of the circle through three points, where the bisectors of Sp–Ep and Sp–Mp meet
         ' as unbounded lines (B False). The 100 only sets a direction. Collinear points give
         ' parallel bisectors and the sentinel. (0,0), (5,5), (10,0) gives (5,0).
         Dim Ang1, Ang2, Ang3, Ang4 As Double
 
-        Dim Cp, tmpp1, tmpp2 As VectorDraw.Geometry.xPoint
-        Dim tmpL1, tmpL2 As VectorDraw.Geometry.xLine
-        Dim Tmpp3, Tmpp4 As VectorDraw.Geometry.xPoint
-        Cp = New VectorDraw.Geometry.xPoint(0, 0, 0)
-        tmpp1 = New VectorDraw.Geometry.xPoint(0, 0, 0)
-        tmpp2 = New VectorDraw.Geometry.xPoint(0, 0, 0)
-        tmpL1 = New VectorDraw.Geometry.xLine(0, 0, 0, 0)
-        tmpL2 = New VectorDraw.Geometry.xLine(0, 0, 0, 0)
-        Tmpp3 = New VectorDraw.Geometry.xPoint(0, 0, 0)
-        Tmpp4 = New VectorDraw.Geometry.xPoint(0, 0, 0)
+        Dim Cp, tmpp1, tmpp2 As xPoint
+        Dim tmpL1, tmpL2 As xLine
+        Dim Tmpp3, Tmpp4 As xPoint
+        Cp = New xPoint(0, 0, 0)
+        tmpp1 = New xPoint(0, 0, 0)
+        tmpp2 = New xPoint(0, 0, 0)
+        tmpL1 = New xLine(0, 0, 0, 0)
+        tmpL2 = New xLine(0, 0, 0, 0)
+        Tmpp3 = New xPoint(0, 0, 0)
+        Tmpp4 = New xPoint(0, 0, 0)
 
-        tmpL1.Sp = New VectorDraw.Geometry.xPoint(Sp)
-        tmpL1.Ep = New VectorDraw.Geometry.xPoint(Ep)
+        tmpL1.Sp = New xPoint(Sp)
+        tmpL1.Ep = New xPoint(Ep)
         tmpp1 = tmpL1.GetMidPoint
         Ang1 = tmpL1.GetAngle
-        Ang2 = Ang1 + VectorDraw.Geometry.Math.Pi / 2
+        Ang2 = Ang1 + Math.PI / 2
         Tmpp3 = tmpp1.Polar(Ang2, 100.0)
         '
         'processing arc
         ' 
-        tmpL2.Sp = New VectorDraw.Geometry.xPoint(Sp)
-        tmpL2.Ep = New VectorDraw.Geometry.xPoint(Mp)
+        tmpL2.Sp = New xPoint(Sp)
+        tmpL2.Ep = New xPoint(Mp)
         tmpp2 = tmpL2.GetMidPoint
         Ang3 = tmpL2.GetAngle
-        Ang4 = Ang3 + VectorDraw.Geometry.Math.Pi / 2
+        Ang4 = Ang3 + Math.PI / 2
         Tmpp4 = tmpp2.Polar(Ang4, 100.0)
 
         Cp = Inters(tmpp1, Tmpp3, tmpp2, Tmpp4, False)
         Return Cp
 
     End Function
-    Public Function Get3ptoSangandEang(ByVal Sp As VectorDraw.Geometry.xPoint, ByVal Mp As VectorDraw.Geometry.xPoint, ByVal Ep As VectorDraw.Geometry.xPoint, ByRef OutSang As Double, ByRef OutEang As Double) As Boolean
-        Dim Cp As VectorDraw.Geometry.xPoint = New VectorDraw.Geometry.xPoint(0, 0, 0)
+    Public Function Get3ptoSangandEang(ByVal Sp As xPoint, ByVal Mp As xPoint, ByVal Ep As xPoint, ByRef OutSang As Double, ByRef OutEang As Double) As Boolean
+        Dim Cp As xPoint = New xPoint(0, 0, 0)
         Try
             Cp = PpptoCenter(Sp, Mp, Ep)
         Catch ex As Exception
@@ -346,8 +346,8 @@ Module Graphic
             ' Finally runs after the Catch too, so the result ends True on every path. The angles
             ' are centre-to-point angles plus π/2, i.e. tangent directions.
             Get3ptoSangandEang = True
-            OutSang = Cp.GetAngle(Sp) + VectorDraw.Geometry.Math.Pi / 2
-            OutEang = Cp.GetAngle(Ep) + VectorDraw.Geometry.Math.Pi / 2
+            OutSang = Cp.GetAngle(Sp) + Math.PI / 2
+            OutEang = Cp.GetAngle(Ep) + Math.PI / 2
         End Try
     End Function
     Public Function PsAdd(ByVal Ps1 As ArrayList, ByVal Ps2 As ArrayList) As ArrayList
@@ -362,7 +362,7 @@ Module Graphic
 
             If Not cc < 0 Then
                 For i = 0 To cc Step 1
-                    Ps.Add(CType(Ps2(i), VectorDraw.Geometry.xPoint))
+                    Ps.Add(CType(Ps2(i), xPoint))
                 Next
 
             End If
@@ -379,38 +379,38 @@ Module Graphic
     ' outpl : output polyline
     ' return: the polyline
     '----------------------------------------------------------------------------
-    Public Function Setpointstopolyline(ByRef Inps As ArrayList, Optional ByVal Finess As Double = 0.5) As VectorDraw.Geometry.xPolyline
+    Public Function Setpointstopolyline(ByRef Inps As ArrayList, Optional ByVal Finess As Double = 0.5) As xPolyline
         ' An arc through the first, middle and last point of a window is kept when no point in the
         ' window is further than Finess from it; otherwise the window is halved. An empty list
         ' gives an empty polyline.
         Dim i, cc, Sp, Mp, Ep As Int64
         Dim tmpps As ArrayList
         Dim dis, Maxdis As Double
-        Dim Arc As VectorDraw.Geometry.xArc
-        Dim Outpl As New VectorDraw.Geometry.xPolyline
+        Dim Arc As xArc
+        Dim Outpl As New xPolyline
         Dim Iscurve As Boolean
         tmpps = New ArrayList
         Iscurve = False
         Try
             cc = Inps.Count - 1
             If cc < 0 Then
-                Return (New VectorDraw.Geometry.xPolyline)
+                Return (New xPolyline)
             End If
         Catch ex As Exception
-            Return (New VectorDraw.Geometry.xPolyline)
+            Return (New xPolyline)
         End Try
         '
         ' create a new ps without same point
         '
         Mp = 0 'where the point to add to 
         tmpps = New ArrayList
-        tmpps.Add(CType(Inps(0), VectorDraw.Geometry.xPoint))
+        tmpps.Add(CType(Inps(0), xPoint))
         For i = 1 To cc
             ' Each point is compared with the last kept point, so a run of points within 1e-8
             ' collapses to one.
-            If Not IsDBNull(CType(Inps(i), VectorDraw.Geometry.xPoint)) And CType(tmpps(Mp), VectorDraw.Geometry.xPoint).Distance(CType(Inps(i), VectorDraw.Geometry.xPoint)) > 0.00000001 Then
+            If Not IsDBNull(CType(Inps(i), xPoint)) And CType(tmpps(Mp), xPoint).Distance(CType(Inps(i), xPoint)) > 0.00000001 Then
                 Mp = Mp + 1
-                tmpps.Add(CType(Inps(i), VectorDraw.Geometry.xPoint))
+                tmpps.Add(CType(Inps(i), xPoint))
             End If
         Next
 
@@ -421,7 +421,7 @@ Module Graphic
         Sp = 0
         ' For a closed path the first window stops halfway, because coincident first and last
         ' points cannot define a three-point arc.
-        If (CType(tmpps(0), VectorDraw.Geometry.xPoint).Distance(CType(tmpps(cc), VectorDraw.Geometry.xPoint)) < 0.0000000001) Then
+        If (CType(tmpps(0), xPoint).Distance(CType(tmpps(cc), xPoint)) < 0.0000000001) Then
             Ep = Int(cc / 2)
         Else
             Ep = cc
@@ -437,11 +437,11 @@ Module Graphic
         While Sp < cc
 
             Maxdis = 0.0
-            Arc = New VectorDraw.Geometry.xArc(0, 0, 0, 0, 0)
-            Arc.PpptoArc(CType(tmpps(Sp), VectorDraw.Geometry.xPoint), CType(tmpps(Mp), VectorDraw.Geometry.xPoint), CType(tmpps(Ep), VectorDraw.Geometry.xPoint))
+            Arc = New xArc(0, 0, 0, 0, 0)
+            Arc.PpptoArc(CType(tmpps(Sp), xPoint), CType(tmpps(Mp), xPoint), CType(tmpps(Ep), xPoint))
 
             For i = Sp To Ep
-                dis = Arc.GetPtoMeDis(CType(tmpps(i), VectorDraw.Geometry.xPoint))
+                dis = Arc.GetPtoMeDis(CType(tmpps(i), xPoint))
                 Maxdis = Math.Max(dis, Maxdis)
             Next
 
@@ -458,7 +458,7 @@ Module Graphic
                 Mp = Int((Ep + Sp) / 2)
                 ' With one step left after an accepted arc, its end point is added with bulge 0.
                 If Ep - Sp = 1 Then
-                    Outpl.Addpointtoend(CType(tmpps(Ep), VectorDraw.Geometry.xPoint), 0.0)
+                    Outpl.Addpointtoend(CType(tmpps(Ep), xPoint), 0.0)
                 End If
             Else
                 '
@@ -491,16 +491,16 @@ Module Graphic
         Try
             Cc = Points.Count - 1
             ' An open list is closed by appending its first point to the caller's own list.
-            If (CType(Points(Cc), VectorDraw.Geometry.xPoint).Distance(CType(Points(0), VectorDraw.Geometry.xPoint)) > 0.00001) Then
+            If (CType(Points(Cc), xPoint).Distance(CType(Points(0), xPoint)) > 0.00001) Then
 
                 Cc = Cc + 1
-                Points.Add(CType(Points(0), VectorDraw.Geometry.xPoint))
+                Points.Add(CType(Points(0), xPoint))
 
             End If
 
             For Ki = 0 To Cc - 1
-                sumX1 = sumX1 + CType(Points(Ki), VectorDraw.Geometry.xPoint).Y * CType(Points(Ki + 1), VectorDraw.Geometry.xPoint).X
-                sumY2 = sumY2 + CType(Points(Ki), VectorDraw.Geometry.xPoint).X * CType(Points(Ki + 1), VectorDraw.Geometry.xPoint).Y
+                sumX1 = sumX1 + CType(Points(Ki), xPoint).Y * CType(Points(Ki + 1), xPoint).X
+                sumY2 = sumY2 + CType(Points(Ki), xPoint).X * CType(Points(Ki + 1), xPoint).Y
             Next
 
             ' sumX1 - sumY2 is minus twice the signed area, so a negative value means
@@ -517,7 +517,7 @@ Module Graphic
     '----------------------------------------------------------------------------
     '             计算两个点的向量叉积     主要用于计算是顺时针,还是逆时针 
     '----------------------------------------------------------------------------
-    Public Function ShiLiangChaJi(ByVal Sp As VectorDraw.Geometry.xPoint, ByVal Ep As VectorDraw.Geometry.xPoint) As Double
+    Public Function ShiLiangChaJi(ByVal Sp As xPoint, ByVal Ep As xPoint) As Double
 
         Dim Tmp As Double
 
@@ -539,15 +539,15 @@ Module Graphic
     '                               ! <0 if triangle P1,P2,P3 is counterclockwise
     'Note : used by Trianglecenter, WithinTriangle, CullSliver2TrianglesPair
     '----------------------------------------------------------------------------
-    Public Function Guaixiang(ByVal P1 As VectorDraw.Geometry.xPoint, ByVal P2 As VectorDraw.Geometry.xPoint, ByVal P3 As VectorDraw.Geometry.xPoint) As Double
-        Dim PA, PB As VectorDraw.Geometry.xPoint
+    Public Function Guaixiang(ByVal P1 As xPoint, ByVal P2 As xPoint, ByVal P3 As xPoint) As Double
+        Dim PA, PB As xPoint
 
-        PA = New VectorDraw.Geometry.xPoint(0, 0, 0)
-        PB = New VectorDraw.Geometry.xPoint(0, 0, 0)
+        PA = New xPoint(0, 0, 0)
+        PB = New xPoint(0, 0, 0)
         ' The result is twice the signed triangle area. P1 (0,0), P2 (1,0), P3 (0,1) gives 1, a
         ' counterclockwise turn with Y up.
-        PA = New VectorDraw.Geometry.xPoint(P2.X - P1.X, P2.Y - P1.Y, 0.0)
-        PB = New VectorDraw.Geometry.xPoint(P3.X - P1.X, P3.Y - P1.Y, 0.0)
+        PA = New xPoint(P2.X - P1.X, P2.Y - P1.Y, 0.0)
+        PB = New xPoint(P3.X - P1.X, P3.Y - P1.Y, 0.0)
         Return ShiLiangChaJi(PA, PB)
 
     End Function
@@ -558,9 +558,9 @@ Module Graphic
     'Input  : P1,P2,P3                           pt   !
     'Output : P0 = barycenter of triangle  P1,P2,P3    !
     '----------------------------------------------------------------------------
-    Public Function GetSjxZx(ByVal P1 As VectorDraw.Geometry.xPoint, ByVal P2 As VectorDraw.Geometry.xPoint, ByVal P3 As VectorDraw.Geometry.xPoint) As VectorDraw.Geometry.xPoint
-        Dim PP0 As VectorDraw.Geometry.xPoint
-        PP0 = New VectorDraw.Geometry.xPoint(0, 0, 0)
+    Public Function GetSjxZx(ByVal P1 As xPoint, ByVal P2 As xPoint, ByVal P3 As xPoint) As xPoint
+        Dim PP0 As xPoint
+        PP0 = New xPoint(0, 0, 0)
         PP0.X = (P1.X + P2.X + P3.X) / 3.0
         PP0.Y = (P1.Y + P2.Y + P3.Y) / 3.0
         Return PP0
@@ -575,15 +575,15 @@ Module Graphic
     'Note : Polygon with more than 3 points (Otherwise call GetSjxZx directly)
     '----------------------------------------------------------------------------
 
-    Function GetDbxZx(ByRef InPoints() As VectorDraw.Geometry.xPoint) As VectorDraw.Geometry.xPoint
+    Function GetDbxZx(ByRef InPoints() As xPoint) As xPoint
         Dim i, n, m As Int64
         Dim area As Double
-        Dim Points(1) As VectorDraw.Geometry.xPoint
+        Dim Points(1) As xPoint
         Dim tris(1) As Double
-        Dim Fcut(3) As VectorDraw.Geometry.xPoint
+        Dim Fcut(3) As xPoint
 
 
-        GetDbxZx = New VectorDraw.Geometry.xPoint(0, 0, 0)
+        GetDbxZx = New xPoint(0, 0, 0)
         area = GetDbxArea(InPoints)
         Try
             n = -1
@@ -593,13 +593,13 @@ Module Graphic
             ' index, so fewer than four entries give the origin, and four entries are treated as
             ' the triangle of the first three.
             If n < 3 Then
-                GetDbxZx = New VectorDraw.Geometry.xPoint(0, 0, 0)
+                GetDbxZx = New xPoint(0, 0, 0)
             ElseIf n = 3 Then
                 GetDbxZx = GetSjxZx(InPoints(0), InPoints(1), InPoints(2))
 
             Else
                 'en un  triangle et un reste a  traiter recursivement
-                Dim reste(n - 1) As VectorDraw.Geometry.xPoint
+                Dim reste(n - 1) As xPoint
                 ' The remainder drops vertex 1 and keeps 0, 2..n, still closed; Fcut holds the
                 ' closed triangle 0, 1, 2.
                 reste(0) = InPoints(0)
@@ -633,10 +633,10 @@ Module Graphic
     '----------------------------------------------------------------------------
     ' get the area of the polygon
     '----------------------------------------------------------------------------
-    Public Function GetDbxArea(ByRef InPoints() As VectorDraw.Geometry.xPoint) As Double
+    Public Function GetDbxArea(ByRef InPoints() As xPoint) As Double
         GetDbxArea = 0
         On Error Resume Next
-        Dim pt, ptf As VectorDraw.Geometry.xPoint
+        Dim pt, ptf As xPoint
         Dim som As Double = 0
         Dim i As Int64 = -1
         i = UBound(InPoints)
@@ -663,7 +663,7 @@ Module Graphic
     '----------------------------------------------------------------------------
     '检查点是否在线上
     '----------------------------------------------------------------------------
-    Public Function ApOnline(ByVal Ap As VectorDraw.Geometry.xPoint, ByVal Aline As VectorDraw.Geometry.xLine) As Boolean
+    Public Function ApOnline(ByVal Ap As xPoint, ByVal Aline As xLine) As Boolean
         Dim x1, x2 As Double
         Dim y1, y2 As Double
         Dim Ltj As Double
@@ -682,7 +682,7 @@ Module Graphic
     '----------------------------------------------------------------------------
     '检查两个点是否在线的同一侧
     '----------------------------------------------------------------------------
-    Public Function Same(ByVal Ap1 As VectorDraw.Geometry.xPoint, ByVal Ap2 As VectorDraw.Geometry.xPoint, ByVal Aline As VectorDraw.Geometry.xLine) As Boolean
+    Public Function Same(ByVal Ap1 As xPoint, ByVal Ap2 As xPoint, ByVal Aline As xLine) As Boolean
         Dim x1, x2, x3 As Double
         Dim y1, y2, y3 As Double
 
@@ -700,14 +700,14 @@ Module Graphic
     '----------------------------------------------------------------------------
     '检查点是否在多边形内
     '----------------------------------------------------------------------------
-    Public Function ApInDbx2(ByVal Ap As VectorDraw.Geometry.xPoint, ByRef InPoints As ArrayList) As Boolean
+    Public Function ApInDbx2(ByVal Ap As xPoint, ByRef InPoints As ArrayList) As Boolean
         Dim i, n As Int64
         Dim TmpInt As Int64
         Dim i1, i2, i3 As Int64
-        Dim InterP As VectorDraw.Geometry.xPoint
-        Dim CurLine As VectorDraw.Geometry.xLine
-        Dim BaseLine As VectorDraw.Geometry.xLine
-        Dim Maxp, Minp As VectorDraw.Geometry.xPoint
+        Dim InterP As xPoint
+        Dim CurLine As xLine
+        Dim BaseLine As xLine
+        Dim Maxp, Minp As xPoint
         TmpInt = 0
 
         Try
@@ -717,21 +717,21 @@ Module Graphic
                 Return False
             End If
 
-            BaseLine = New VectorDraw.Geometry.xLine(0, 0, 0, 0)
+            BaseLine = New xLine(0, 0, 0, 0)
             BaseLine.Sp = Ap
-            BaseLine.Ep = New VectorDraw.Geometry.xPoint(Ap.X, Ap.Y, 0)
-            Maxp = New VectorDraw.Geometry.xPoint(0, 0, 0)
-            Minp = New VectorDraw.Geometry.xPoint(0, 0, 0)
+            BaseLine.Ep = New xPoint(Ap.X, Ap.Y, 0)
+            Maxp = New xPoint(0, 0, 0)
+            Minp = New xPoint(0, 0, 0)
             PsToMaxpMinp(InPoints, Maxp, Minp)
             ' The ray runs right from Ap for 1000 units plus the polygon's width.
             BaseLine.Ep.X = BaseLine.Ep.X + 1000 + Math.Abs(Maxp.X - Minp.X)
 
 
             For i = 1 To n
-                CurLine = New VectorDraw.Geometry.xLine(0, 0, 0, 0)
+                CurLine = New xLine(0, 0, 0, 0)
 
-                CurLine.Sp = CType(InPoints(i - 1), VectorDraw.Geometry.xPoint)
-                CurLine.Ep = CType(InPoints(i), VectorDraw.Geometry.xPoint)
+                CurLine.Sp = CType(InPoints(i - 1), xPoint)
+                CurLine.Ep = CType(InPoints(i), xPoint)
 
                 i1 = (i + 1) Mod n
                 i2 = (i + 2) Mod n
@@ -740,7 +740,7 @@ Module Graphic
                 ' Only edges i-1→i are tested, so the list must repeat its first point to include
                 ' the closing edge. An odd number of hits means inside. Fewer than four entries,
                 ' or an exception, give False.
-                If InterP.X > -1.0E+200 Or InterP.Y > -1.0E+200 Or ApOnline(CType(InPoints(i1), VectorDraw.Geometry.xPoint), BaseLine) And (Not ApOnline(CType(InPoints(i2), VectorDraw.Geometry.xPoint), BaseLine) And Not Same(CType(InPoints(i), VectorDraw.Geometry.xPoint), CType(InPoints(i1), VectorDraw.Geometry.xPoint), BaseLine) Or ApOnline(CType(InPoints(i2), VectorDraw.Geometry.xPoint), BaseLine) And Not Same(CType(InPoints(i), VectorDraw.Geometry.xPoint), CType(InPoints(i3), VectorDraw.Geometry.xPoint), BaseLine)) Then
+                If InterP.X > -1.0E+200 Or InterP.Y > -1.0E+200 Or ApOnline(CType(InPoints(i1), xPoint), BaseLine) And (Not ApOnline(CType(InPoints(i2), xPoint), BaseLine) And Not Same(CType(InPoints(i), xPoint), CType(InPoints(i1), xPoint), BaseLine) Or ApOnline(CType(InPoints(i2), xPoint), BaseLine) And Not Same(CType(InPoints(i), xPoint), CType(InPoints(i3), xPoint), BaseLine)) Then
                     TmpInt = TmpInt + 1
                 End If
 
@@ -763,15 +763,15 @@ Module Graphic
     '         xy         pt, x,y Coordinates of the point of interest
     'Output : APinDbx   bool, TRUE if point P is in polygon, FALSE otherwise
     '----------------------------------------------------------------------------
-    Public Function ApInDbx(ByVal Ap As VectorDraw.Geometry.xPoint, ByRef InPoints As ArrayList) As Boolean
-        Dim pt1, pt2 As VectorDraw.Geometry.xPoint
+    Public Function ApInDbx(ByVal Ap As xPoint, ByRef InPoints As ArrayList) As Boolean
+        Dim pt1, pt2 As xPoint
         Dim som As Integer = 0
         Dim xsom As Double
         Dim i As Int64
         If InPoints.Count > 0 Then
             For i = 0 To InPoints.Count - 2
-                pt1 = CType(InPoints(i), VectorDraw.Geometry.xPoint)
-                pt2 = CType(InPoints(i + 1), VectorDraw.Geometry.xPoint)
+                pt1 = CType(InPoints(i), xPoint)
+                pt2 = CType(InPoints(i + 1), xPoint)
                 ' Horizontal edges are parallel to the ray and skipped.
                 If pt1.Y = pt2.Y Then GoTo suite
                 If Ap.Y < Math.Min(pt1.Y, pt2.Y) Then GoTo suite
@@ -797,15 +797,15 @@ suite:
     '----------------------------------------------------------------------------
     Public Function ADbxInDbx(ByVal Inps As ArrayList, ByVal OutPs As ArrayList) As Boolean
         Dim i, c, j, k As Int64
-        Dim InterP As VectorDraw.Geometry.xPoint
+        Dim InterP As xPoint
         Dim Cin As Boolean
 
 
-        Dim Maxp1, Minp1, Maxp2, Minp2 As VectorDraw.Geometry.xPoint
-        Maxp1 = New VectorDraw.Geometry.xPoint(0, 0, 0)
-        Maxp2 = New VectorDraw.Geometry.xPoint(0, 0, 0)
-        Minp1 = New VectorDraw.Geometry.xPoint(0, 0, 0)
-        Minp2 = New VectorDraw.Geometry.xPoint(0, 0, 0)
+        Dim Maxp1, Minp1, Maxp2, Minp2 As xPoint
+        Maxp1 = New xPoint(0, 0, 0)
+        Maxp2 = New xPoint(0, 0, 0)
+        Minp1 = New xPoint(0, 0, 0)
+        Minp2 = New xPoint(0, 0, 0)
         PsToMaxpMinp(Inps, Maxp1, Minp1)
         PsToMaxpMinp(OutPs, Maxp2, Minp2)
         Try
@@ -822,7 +822,7 @@ suite:
 
                     ' At most the first six inner points are tested, and one inside is enough.
                     For i = 0 To Math.Min(c, 5)
-                        Cin = Cin Or ApInDbx(CType(Inps.Item(i), VectorDraw.Geometry.xPoint), OutPs)
+                        Cin = Cin Or ApInDbx(CType(Inps.Item(i), xPoint), OutPs)
                     Next i
                     ADbxInDbx = ADbxInDbx And Cin
                     If ADbxInDbx Then
@@ -832,7 +832,7 @@ suite:
                             ' overlapping edges have Div 0 in Inters and are not counted.
                             For i = 1 To c
                                 For j = 1 To k
-                                    InterP = Inters(CType(Inps.Item(i - 1), VectorDraw.Geometry.xPoint), CType(Inps.Item(i), VectorDraw.Geometry.xPoint), CType(OutPs.Item(j - 1), VectorDraw.Geometry.xPoint), CType(OutPs.Item(j), VectorDraw.Geometry.xPoint), True)
+                                    InterP = Inters(CType(Inps.Item(i - 1), xPoint), CType(Inps.Item(i), xPoint), CType(OutPs.Item(j - 1), xPoint), CType(OutPs.Item(j), xPoint), True)
                                     If InterP.X > -1.0E+200 Or InterP.Y > -1.0E+200 Then
                                         ADbxInDbx = False
                                         Exit Function
@@ -865,20 +865,20 @@ suite:
     '
     '           sl : return the line to ap and is perpendicular with line or pline
     '----------------------------------------------------------------------------
-    Public Function GetSL(ByVal Sp As VectorDraw.Geometry.xPoint, ByVal Ep As VectorDraw.Geometry.xPoint, ByVal Bul As Double, ByVal Ap As VectorDraw.Geometry.xPoint) As VectorDraw.Geometry.xPoint
+    Public Function GetSL(ByVal Sp As xPoint, ByVal Ep As xPoint, ByVal Bul As Double, ByVal Ap As xPoint) As xPoint
         ' Gives a point 100 units from Ap along the line or the arc tangent, forming a short
         ' direction line through Ap. Ap must be within 10 units of the line or arc; otherwise a
         ' message box is shown and (0,0,0) is returned.
-        Dim Line1 As VectorDraw.Geometry.xLine
-        Dim Arc1 As VectorDraw.Geometry.xArc
-        Dim Cp As VectorDraw.Geometry.xPoint
+        Dim Line1 As xLine
+        Dim Arc1 As xArc
+        Dim Cp As xPoint
         Dim Ang As Double
         Dim Dis As Double
-        GetSL = New VectorDraw.Geometry.xPoint(0, 0, 0)
+        GetSL = New xPoint(0, 0, 0)
         If Bul = 0 Then
-            Line1 = New VectorDraw.Geometry.xLine(0, 0, 0, 0)
-            Line1.Sp = New VectorDraw.Geometry.xPoint(Sp)
-            Line1.Ep = New VectorDraw.Geometry.xPoint(Ep)
+            Line1 = New xLine(0, 0, 0, 0)
+            Line1.Sp = New xPoint(Sp)
+            Line1.Ep = New xPoint(Ep)
             If (Line1.GetPtoMeDis(Ap) <= 10) Then
                 Ang = Line1.GetAngle
                 GetSL = Ap.Polar(Ang, 100)
@@ -909,14 +909,14 @@ suite:
     '----------------------------------------------------------------------------
     ' SpandEptoArc builds the arc from the start point, the end point and the bulge
     '----------------------------------------------------------------------------
-    Public Function SpandEptoArc(ByVal Sp As VectorDraw.Geometry.xPoint, ByVal Ep As VectorDraw.Geometry.xPoint, ByVal Bulge As Double) As VectorDraw.Geometry.xArc
+    Public Function SpandEptoArc(ByVal Sp As xPoint, ByVal Ep As xPoint, ByVal Bulge As Double) As xArc
         ' Bulge here is the arc's height over the chord divided by half the chord. A positive
         ' bulge puts the arc to the right of Sp→Ep. For any non-zero bulge, Sang to Eang runs
         ' counterclockwise, so negative bulges take Sang at Ep.
         Dim zjj, aPhi, pwc, racAP, rot, R, xx As Double
-        Dim Arc As New VectorDraw.Geometry.xArc(0, 0, 0, 0, 0)
+        Dim Arc As New xArc(0, 0, 0, 0, 0)
         Arc.Layer = "ZSQ"
-        Dim Dxp As New VectorDraw.Geometry.xPoint(0, 0, 0)
+        Dim Dxp As New xPoint(0, 0, 0)
 
         '-----------------------------------------------------------------
         ' 计算夹角
@@ -933,7 +933,7 @@ suite:
 
         R = racAP * Math.Abs(Bulge)
 
-        Dxp = New VectorDraw.Geometry.xPoint((Sp.X + Ep.X) / 2, (Sp.Y + Ep.Y) / 2, 0)
+        Dxp = New xPoint((Sp.X + Ep.X) / 2, (Sp.Y + Ep.Y) / 2, 0)
 
 
         '-----------------------------------------------------------------
@@ -958,7 +958,7 @@ suite:
         ElseIf (Bulge = 1.0) Then
             ' Exactly 1 or -1 is a half circle centred on the chord midpoint with radius half the
             ' chord. The test is exact equality, so 0.9999999 takes the general branch.
-            Arc.Cp = New VectorDraw.Geometry.xPoint(Dxp)
+            Arc.Cp = New xPoint(Dxp)
             Arc.R = racAP
             Arc.Sang = Arc.Cp.GetAngle(Sp)
 
@@ -1003,7 +1003,7 @@ suite:
 
         ElseIf (Bulge = -1.0) Then
 
-            Arc.Cp = New VectorDraw.Geometry.xPoint(Dxp)
+            Arc.Cp = New xPoint(Dxp)
             Arc.R = racAP
             Arc.Sang = Arc.Cp.GetAngle(Ep)
 

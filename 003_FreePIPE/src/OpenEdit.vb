@@ -67,7 +67,7 @@ Public Class OpenEdit
         SelectPanel.SelectedIndex = 1
         DrawBox.BaseControl.Focus()
 
-        DrawBox.BaseControl.ActiveDocument.New()
+        DrawBox.BaseControl.ActiveDocument.[New]()
         NowShape.Shape.DrawMe(DrawBox)
         DrawBox.BaseControl.ActiveDocument.ZoomAll()
     End Sub
@@ -266,7 +266,7 @@ Public Class OpenEdit
             End If
         End If
         SelectPanel.SelectedIndex = 1
-        DrawBox.BaseControl.ActiveDocument.New()
+        DrawBox.BaseControl.ActiveDocument.[New]()
         NowShape.Shape.DrawMe(DrawBox)
         DrawBox.BaseControl.Focus()
         DrawBox.BaseControl.ActiveDocument.ZoomAll()
@@ -378,7 +378,7 @@ Public Class OpenEdit
                         End If
                 End Select
             Next
-            DrawBox.BaseControl.ActiveDocument.New()
+            DrawBox.BaseControl.ActiveDocument.[New]()
             Allshapelist.Clear()
             ' Entities are handled in file order. The first circle, or the first closed polyline,
             ' is returned at once as the whole contour, and earlier arcs and lines are dropped.

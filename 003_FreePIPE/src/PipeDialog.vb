@@ -84,7 +84,7 @@ Public Class PipeDialog
 
     Private Sub PipeDialog_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         SetLanguage()
-        ' When DogCheck returns False, outside diameter and thickness become editable.
+        ' When DogCheck returns False, outside diameter and thickness are locked (the designer leaves them editable).
         If Not MyDog.DogCheck Then
             PipeDataEdit.PipeODLock = False
             PipeDataEdit.PipeTLock = False

@@ -8,7 +8,7 @@ Public Class Setting
         Me.Close()
     End Sub
 
-    Private Sub Cancel_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Cancel_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cancel_Button.Click
        
         Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.Close()

@@ -14,6 +14,14 @@ Partial Public Class xEndcut
         _Ang = Ang_
         _Director = DirectorType.ToStart
     End Sub
+    Public Sub New(ByVal S As xPipeShape)
+        MyBase.New(S)
+        _Type = ShapeType.EndCut
+        If TypeOf S Is xEndcut Then
+            _Ang = CType(S, xEndcut)._Ang
+            _Director = CType(S, xEndcut)._Director
+        End If
+    End Sub
 
     Public Property Ang() As Double
         Get
@@ -155,7 +163,7 @@ Partial Public Class xEndcut
     ''' Extremes of Dis over both lines, sampled at 2° without notches or offset. Returns [max,
     ''' min], or an empty list when the profile does not have two lines.
     ''' </summary>
-    Public Function GetMaxpAndMinp() As ArrayList
+    Public Overridable Function GetMaxpAndMinp() As ArrayList
         Dim R As New ArrayList
         Dim MaxP As New xPipePoint(0, -1.0E+200)
         Dim MinP As New xPipePoint(0, 1.0E+200)
@@ -323,7 +331,7 @@ Partial Public Class xEndcut
             TmpL = TmpLs(1)
             Dim a As Double
             Select Case Bevel.Type
-                Case BevelType.Inside
+                Case BevelType.DynamicBevel
                     a = Bevel.GetBevelByAng(0)
                     ' Axial shift of the outer edge for a bevel angle a, taken in radians: Dis =
                     ' Thickness·tan(a). With Thickness 5 and a = 30° (0.5236), Dis ≈ 2.89.
@@ -342,15 +350,15 @@ Partial Public Class xEndcut
                         NewIL.Add(ILmp)
                         NewOL.Add(OTmp)
                     Next
-                Case BevelType.OutSide
+                Case BevelType.FixationBevel
                     a = Bevel.GetBevelByAng(0)
                     Dis = Thickness * Math.Tan(a)
                     For i As Long = 0 To InL.Count - 1
                         ILmp = InL(i)
                         OTmp = TmpL(i)
                         If _Director = DirectorType.ToStart Then
-                            ' OutSide shifts list 0 by a constant Dis only, without the Max
-                            ' against list 1 used by Inside and Both.
+                            ' FixationBevel shifts list 0 by a constant Dis only, without the
+                            ' Max against list 1 used by the two dynamic types.
                             ILmp = New xPipePoint(ILmp.Ang, ILmp.Dis + Dis)
                         Else
                             ILmp = New xPipePoint(ILmp.Ang, ILmp.Dis - Dis)
@@ -358,14 +366,14 @@ Partial Public Class xEndcut
                         NewIL.Add(ILmp)
                         NewOL.Add(OTmp)
                     Next
-                Case BevelType.Both
+                Case BevelType.DynamicBevel_8Point
                     For i As Integer = 0 To InL.Count - 1
                         ILmp = InL(i)
                         OTmp = TmpL(i)
                         ITmp = InL(i)
 
-                        ' Both reads the bevel at each sample angle, so the shift can vary around
-                        ' the pipe. Inside and OutSide apply the value at angle 0 to every point.
+                        ' DynamicBevel_8Point reads the bevel at each sample angle, so the shift can
+                        ' vary around the pipe. The other two types apply one value to every point.
                         a = Bevel.GetBevelByAng(ILmp.Ang)
                         Dis = Thickness * Math.Tan(a)
                         If _Director = DirectorType.ToStart Then
@@ -411,14 +419,14 @@ Partial Public Class xEndcut
         Return TmpLs
     End Function
 
-    Public Function OutPutLines(Optional Stp As Double = PI / 180 * 2) As ArrayList
+    Public Overridable Function OutPutLines(Optional Stp As Double = PI / 180 * 2) As ArrayList
         Dim TmpLs As ArrayList
         TmpLs = CreateOutPutLines(Stp)
         InsertNotch(TmpLs, Stp)
         Return TmpLs
     End Function
 
-    Public Function CreateOutPutLines(Optional Stp As Double = PI / 180 * 1) As ArrayList
+    Public Overridable Function CreateOutPutLines(Optional Stp As Double = PI / 180 * 1) As ArrayList
         Dim R As New ArrayList
         Dim InL As New ArrayList
         Dim TmpL As New ArrayList
@@ -554,7 +562,7 @@ Partial Public Class xEndcut
             TmpL = TmpLs(1)
             Dim a As Double
             Select Case Bevel.Type
-                Case BevelType.Inside
+                Case BevelType.DynamicBevel
                     a = Bevel.GetBevelByAng(0)
                     Dis = Thickness * Math.Tan(a)
                     For i As Long = 0 To InL.Count - 1
@@ -568,7 +576,7 @@ Partial Public Class xEndcut
                         NewIL.Add(ILmp)
                         NewOL.Add(OTmp)
                     Next
-                Case BevelType.OutSide
+                Case BevelType.FixationBevel
                     a = Bevel.GetBevelByAng(0)
                     Dis = Thickness * Math.Tan(a)
                     For i As Long = 0 To InL.Count - 1
@@ -582,7 +590,7 @@ Partial Public Class xEndcut
                         NewIL.Add(ILmp)
                         NewOL.Add(OTmp)
                     Next
-                Case BevelType.Both
+                Case BevelType.DynamicBevel_8Point
                     For i As Integer = 0 To InL.Count - 1
                         ILmp = InL(i)
                         OTmp = TmpL(i)

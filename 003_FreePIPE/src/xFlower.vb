@@ -14,6 +14,25 @@ Public Class xFlower
         Bevel.F_Bevel = 0
         '******************默认为没有R
     End Sub
+    Sub New(ByVal S As xPipeShape)
+        MyBase.New(S)
+        _Type = ShapeType.FLower
+        If TypeOf S Is xFlower Then
+            For Each Pl As xPolyline In CType(S, xFlower).Shapes
+                _Shapes.Add(New xPolyline(Pl))
+            Next
+        End If
+    End Sub
+    ''' <summary>
+    ''' Like xOpen: the outlines are turned half a turn about their origin together with the base
+    ''' reverse.
+    ''' </summary>
+    Overloads Sub Reverse()
+        MyBase.Reverse()
+        For i As Integer = 0 To _Shapes.Count - 1
+            _Shapes(i) = CType(_Shapes(i), xPolyline).Rotation(New xPoint(0, 0, 0), Math.PI)
+        Next
+    End Sub
     Public Property Shapes() As ArrayList
         Get
             Return _Shapes
@@ -115,7 +134,7 @@ Public Class xFlower
                         Dim strs2() As String = Split(Str, ":")
                         Select Case strs2(0)
                             Case "SHAPE_TYPE"
-                                _Type = ShapeType.Open
+                                _Type = ShapeType.FLower
                             Case "OUTDIAMETER"
                                 '*************型钢主要用到两个参数***********************************
                                 If strs2.Count > 1 Then OutDiameter = Val(strs2(1))

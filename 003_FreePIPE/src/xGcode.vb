@@ -133,9 +133,9 @@ Public Class xGcode
                 _Pipe.ShapesSort(False)
                 For Each xxs As xPipeShape In _Pipe.Shapes
                     If xxs.IsSaveGcode Then
-                        ' Node shapes are listed in the report but give no code and are not
+                        ' Notches are listed in the report but give no code and are not
                         ' counted in the length or cut totals.
-                        If xxs.Type <> xPipeShapeTypes.Node Then
+                        If xxs.Type <> ShapeType.Notch Then
                             ' The same FromPoint object goes to every shape, and its Ang is read
                             ' after the loop for the return move.
                             Line_gcodes = xxs.GetGcodes(FromPoint, _GCType, _LeadInLen, _LeadOutLen, _NormailSpeed, Offset)

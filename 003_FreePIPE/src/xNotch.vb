@@ -10,6 +10,14 @@ Public Class xNotch
         _Width = Width_
         _Director = Direc_
     End Sub
+    Public Sub New(ByVal S As xPipeShape)
+        MyBase.New(S)
+        _Type = ShapeType.Notch
+        If TypeOf S Is xNotch Then
+            _Width = CType(S, xNotch)._Width
+            _Director = CType(S, xNotch)._Director
+        End If
+    End Sub
     Public Property Width As Double
         Get
             Return _Width

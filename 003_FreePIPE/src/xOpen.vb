@@ -10,6 +10,17 @@ Public Class xOpen
         ' By default the opening is a circle of radius 25 at the shape origin.
         _Shape = New xCircle(0, 0, 25).ToPolyline
     End Sub
+    Public Sub New(ByVal S As xPipeShape)
+        MyBase.New(S)
+        _Type = ShapeType.Open
+        If TypeOf S Is xOpen Then
+            _Shape = New xPolyline(CType(S, xOpen)._Shape)
+            _OffsetDis = CType(S, xOpen)._OffsetDis
+            _Ps = CType(S, xOpen)._Ps
+        Else
+            _Shape = New xCircle(0, 0, 25).ToPolyline
+        End If
+    End Sub
     Public Property Shape As xPolyline
         Get
             Return _Shape

@@ -74,30 +74,32 @@ Public Class xPipe
         ' not listed is not carried over.
         For Each SP1 In Np.Shapes
             Select Case SP1.Type
-                Case xPipeShapeType.EndCut
+                Case ShapeType.EndCut
                     E1 = New xEndcut(SP1)
                     _Shapes.Add(E1)
-                Case xPipeShapeType.Notch
+                Case ShapeType.Notch
                     P1 = New xNotch(SP1)
                     _Shapes.Add(P1)
-                Case xPipeShapeType.Open
+                Case ShapeType.Open
                     O1 = New xOpen(SP1)
                     _Shapes.Add(O1)
-                Case xPipeShapeType.Penetration
+                Case ShapeType.Penetration
                     PN1 = New xPenetration(SP1)
                     _Shapes.Add(PN1)
-                Case xPipeShapeType.Pipe
+                Case ShapeType.Shape
                     SP1 = New xPipeShape(SP1)
                     _Shapes.Add(SP1)
-                Case xPipeShapeType.Sit
+                Case ShapeType.Sit
                     S1 = New xSit(SP1)
                     _Shapes.Add(S1)
-                Case xPipeShapeType.ThreePly
+                Case ShapeType.ThreePly
                     Th1 = New xThreeply(SP1)
                     _Shapes.Add(Th1)
-                Case xPipeShapeType.Trevet
+                Case ShapeType.Trevet
                     T1 = New xTrevet(SP1)
                     _Shapes.Add(T1)
+                Case ShapeType.FLower
+                    _Shapes.Add(New xFlower(SP1))
             End Select
         Next
     End Sub
@@ -347,7 +349,7 @@ Public Class xPipe
         ' this alternation.
         For I = 0 To _Shapes.Count - 1
             E1 = _Shapes(I)
-            If E1.Type = xPipeShapeType.EndCut Then
+            If E1.Type = ShapeType.EndCut Then
                 CordNo += 1
                 EE1 = E1
                 If CordNo Mod 2 = 1 Then
@@ -356,7 +358,7 @@ Public Class xPipe
                     EE1.Director = DirectorType.ToEnd
                 End If
                 E1 = EE1
-            ElseIf E1.Type = xPipeShapeType.Sit Then
+            ElseIf E1.Type = ShapeType.Sit Then
                 CordNo += 1
                 S1 = E1
                 If CordNo Mod 2 = 1 Then
@@ -365,7 +367,7 @@ Public Class xPipe
                     S1.Director = DirectorType.ToEnd
                 End If
                 E1 = S1
-            ElseIf E1.Type = xPipeShapeType.ThreePly Then
+            ElseIf E1.Type = ShapeType.ThreePly Then
                 CordNo += 1
                 TT1 = E1
                 If CordNo Mod 2 = 1 Then
@@ -374,7 +376,7 @@ Public Class xPipe
                     TT1.Director = DirectorType.ToEnd
                 End If
                 E1 = TT1
-            ElseIf E1.Type = xPipeShapeType.Trevet Then
+            ElseIf E1.Type = ShapeType.Trevet Then
                 CordNo += 1
                 T1 = E1
                 If CordNo Mod 2 = 1 Then
@@ -391,12 +393,12 @@ Public Class xPipe
 
         For I = 0 To _Shapes.Count - 1
             E1 = _Shapes(I)
-            If E1.Type = xPipeShapeType.Notch Then
+            If E1.Type = ShapeType.Notch Then
                 SL1.Add(E1)
-            ElseIf E1.Type = xPipeShapeType.EndCut _
-                    Or E1.Type = xPipeShapeType.Sit _
-                    Or E1.Type = xPipeShapeType.ThreePly _
-                    Or E1.Type = xPipeShapeType.Trevet Then
+            ElseIf E1.Type = ShapeType.EndCut _
+                    Or E1.Type = ShapeType.Sit _
+                    Or E1.Type = ShapeType.ThreePly _
+                    Or E1.Type = ShapeType.Trevet Then
                 '将两端向圆管内缩来计算与内缩后的切割边交线的弓型开口，避免在线上求交
                 '如果超过原切割边就会有异常
                 E1.DeleteNotch(-1)
@@ -463,7 +465,7 @@ Public Class xPipe
             ' reassigns directors and notch attachments.
             ShapesSort()
             For Each Eb In _Shapes
-                If Eb.Type = xPipeShapeType.EndCut Or Eb.Type = xPipeShapeType.Sit Or Eb.Type = xPipeShapeType.ThreePly Or Eb.Type = xPipeShapeType.Trevet Then
+                If Eb.Type = ShapeType.EndCut Or Eb.Type = ShapeType.Sit Or Eb.Type = ShapeType.ThreePly Or Eb.Type = ShapeType.Trevet Then
                     EE = Eb
                     ' Returns the first cut-type shape with ToStart. If none has ToStart, EE
                     ' still holds the last cut-type shape scanned. The result is Nothing when
@@ -475,13 +477,13 @@ Public Class xPipe
                 End If
             Next
             If Not EE Is Nothing Then
-                If EE.Type = xPipeShapeType.EndCut Then
+                If EE.Type = ShapeType.EndCut Then
                     EE2 = New xEndcut(EE)
-                ElseIf EE.Type = xPipeShapeType.Sit Then
+                ElseIf EE.Type = ShapeType.Sit Then
                     EE2 = New xSit(EE)
-                ElseIf EE.Type = xPipeShapeType.ThreePly Then
+                ElseIf EE.Type = ShapeType.ThreePly Then
                     EE2 = New xThreeply(EE)
-                ElseIf EE.Type = xPipeShapeType.Trevet Then
+                ElseIf EE.Type = ShapeType.Trevet Then
                     EE2 = New xTrevet(EE)
                 End If
             End If
@@ -495,7 +497,7 @@ Public Class xPipe
             Dim EE2 As xEndcut = Nothing
             ShapesSort()
             For Each Eb In _Shapes
-                If Eb.Type = xPipeShapeType.EndCut Or Eb.Type = xPipeShapeType.Sit Or Eb.Type = xPipeShapeType.ThreePly Or Eb.Type = xPipeShapeType.Trevet Then
+                If Eb.Type = ShapeType.EndCut Or Eb.Type = ShapeType.Sit Or Eb.Type = ShapeType.ThreePly Or Eb.Type = ShapeType.Trevet Then
                     EE = Eb
                     ' Keeps the last ToEnd cut-type shape in sorted order. The result is a new
                     ' object built from it, or Nothing if no shape has ToEnd.
@@ -506,13 +508,13 @@ Public Class xPipe
             Next
             If Not EE2 Is Nothing Then
                 EE = EE2
-                If EE.Type = xPipeShapeType.EndCut Then
+                If EE.Type = ShapeType.EndCut Then
                     EE2 = New xEndcut(EE)
-                ElseIf EE.Type = xPipeShapeType.Sit Then
+                ElseIf EE.Type = ShapeType.Sit Then
                     EE2 = New xSit(EE)
-                ElseIf EE.Type = xPipeShapeType.ThreePly Then
+                ElseIf EE.Type = ShapeType.ThreePly Then
                     EE2 = New xThreeply(EE)
-                ElseIf EE.Type = xPipeShapeType.Trevet Then
+                ElseIf EE.Type = ShapeType.Trevet Then
                     EE2 = New xTrevet(EE)
                 End If
             End If
@@ -630,6 +632,18 @@ Public Class xPipe
                     TR = New xTrevet(114.3, 5, Math.PI / 2, 0, 114.3, 5, 114.3, 5, 1.0471975511965976, Math.PI / 2, 0, 0, 0)
                     TR.FromStrings(SA1)
                     _Shapes.Add(TR)
+                Case "START_FLOWER"
+                    SA1 = New ArrayList
+                    SA1.Add(S)
+                    LastKey = "FLOWER"
+                Case "END_FLOWER"
+                    SA1.Add(S)
+                    LastKey = ""
+                    ' FromStrings appends its outlines, so the default circle is dropped first.
+                    Dim FL As New xFlower(114.3, 5, Math.PI / 2, 200)
+                    FL.Shapes = New ArrayList
+                    FL.FromStrings(SA1)
+                    _Shapes.Add(FL)
                 Case Else
                     ' Outside a block each line is split on ':'. START_PIPE, END_PIPE and
                     ' unknown keys match no case and are ignored.
@@ -681,38 +695,42 @@ Public Class xPipe
         Na.ShapesSort()
         For Each Ep In Na.Shapes
             Select Case Ep.Type
-                Case xPipeShapeType.EndCut
+                Case ShapeType.EndCut
                     Dim E As New xEndcut(Ep)
                     E.Reverse()
                     SA.Add(E)
-                Case xPipeShapeType.Notch
+                Case ShapeType.Notch
                     Dim N As New xNotch(Ep)
                     N.Reverse()
                     SA.Add(N)
-                Case xPipeShapeType.Open
+                Case ShapeType.Open
                     Dim O As New xOpen(Ep)
                     O.Reverse()
                     SA.Add(O)
-                Case xPipeShapeType.Penetration
+                Case ShapeType.Penetration
                     Dim P As New xPenetration(Ep)
                     P.Reverse()
                     SA.Add(P)
-                Case xPipeShapeType.Pipe
+                Case ShapeType.Shape
                     Ep = New xPipeShape(Ep)
                     Ep.Reverse()
                     SA.Add(Ep)
-                Case xPipeShapeType.Sit
+                Case ShapeType.Sit
                     Dim S As New xSit(Ep)
                     S.Reverse()
                     SA.Add(S)
-                Case xPipeShapeType.ThreePly
+                Case ShapeType.ThreePly
                     Dim T As New xThreeply(Ep)
                     T.Reverse()
                     SA.Add(T)
-                Case xPipeShapeType.Trevet
+                Case ShapeType.Trevet
                     Dim T As New xTrevet(Ep)
                     T.Reverse()
                     SA.Add(T)
+                Case ShapeType.FLower
+                    Dim F As New xFlower(Ep)
+                    F.Reverse()
+                    SA.Add(F)
             End Select
         Next
         ' The result keeps the order of the sort before reversal and is not sorted again here.
@@ -884,11 +902,11 @@ Public Class xPipe
         Ns = Np.GetStartEndCut
         ' Ns is rebuilt through its own type's constructor before DisWithStart is shifted.
         ' Without this, the entry in Np.Shapes returned by GetStartEndCut would be moved.
-        If Ns.Type = xPipeShapeType.Sit Then
+        If Ns.Type = ShapeType.Sit Then
             Ns = New xSit(Ns)
-        ElseIf Ns.Type = xPipeShapeType.ThreePly Then
+        ElseIf Ns.Type = ShapeType.ThreePly Then
             Ns = New xThreeply(Ns)
-        ElseIf Ns.Type = xPipeShapeType.Trevet Then
+        ElseIf Ns.Type = ShapeType.Trevet Then
             Ns = New xTrevet(Ns)
         Else
             Ns = New xEndcut(Ns)
@@ -1200,7 +1218,7 @@ Public Class xPipe
         For Each Ps In _Shapes
             ' Notches get no lines of their own. ShapesSort has already attached them to end
             ' cuts.
-            If Ps.Type <> xPipeShapeType.Notch Then
+            If Ps.Type <> ShapeType.Notch Then
                 C1 = Ps.GetCuttingLines(New xPipePoint(0, 0), Gt.AngleStp, Gt.LenStp, LeadInLen, LeadOutLen, 0)
                 If C1.Count = 2 Then
                     C2.Add(C1)
@@ -1287,7 +1305,7 @@ Public Class xPipe
             EA = New ArrayList
             RA = New ArrayList
             SA = New ArrayList
-            If Ps.Type <> xPipeShapeType.Notch Then
+            If Ps.Type <> ShapeType.Notch Then
                 C1 = Ps.GetCuttingLines(New xPipePoint(0, 0), Gt.AngleStp, Gt.LenStp, LeadInLen, LeadOutLen, 0)
                 If C1.Count = 2 Then
                     C2.Add(C1)
@@ -1373,7 +1391,7 @@ Public Class xPipe
             EA = New ArrayList
             RA = New ArrayList
             SA = New ArrayList
-            If Ps.Type <> xPipeShapeType.Notch Then
+            If Ps.Type <> ShapeType.Notch Then
                 If ShowBevel = True Then
                     C1 = Ps.OutPutLinesWithBevel(0.03490658503988659, 2, 0)
                 Else
@@ -1454,7 +1472,7 @@ Public Class xPipe
         ShapesSort()
 
         For Each Ps In _Shapes
-            If Ps.Type <> xPipeShapeType.Notch Then
+            If Ps.Type <> ShapeType.Notch Then
                 If ShowBevel = True Then
                     C1 = Ps.OutPutLinesWithBevel(0.03490658503988659, 2, 0)
                 Else
@@ -1613,7 +1631,7 @@ Public Class xPipe
             ' check.
             Pr2.X = Math.Max(Pr2.X, Ps.DisWithStart)
             Pr5.X = Math.Min(Pr5.X, Ps.DisWithStart)
-            If Ps.Type <> xPipeShapeType.Notch Then
+            If Ps.Type <> ShapeType.Notch Then
                 Lt1 = New ArrayList
                 Lt2 = New ArrayList
                 Pl = New xPolyline
@@ -1716,7 +1734,7 @@ Public Class xPipe
         For Each Ps In _Shapes
             Pr2.X = Math.Max(Pr2.X, Ps.DisWithStart)
             Pr5.X = Math.Min(Pr5.X, Ps.DisWithStart)
-            If Ps.Type <> xPipeShapeType.Notch Then
+            If Ps.Type <> ShapeType.Notch Then
                 Lt1 = New ArrayList
                 Lt2 = New ArrayList
                 Pl = New xPolyline

@@ -122,7 +122,7 @@ Public Class xPipeInsert
         For Each ts As xPipeShape In ptp
             Dim ttype As String = ts.Type
             ' The type code picks the shape class: 1 end cut, 2 sit, 3 open, 4 penetration, 5
-            ' notch, 6 threeply, 7 trevet. Shapes of any other type are dropped.
+            ' notch, 6 threeply, 7 trevet, 8 flower. Shapes of any other type are dropped.
             Select Case ttype
                 Case 1
                     newEndcut = New xEndcut(ts)
@@ -159,6 +159,11 @@ Public Class xPipeInsert
                     newTrevet.Rotation += _Rotation
                     newTrevet.DisWithStart += _DisWithSP
                     Me._Shapes.Add(newTrevet)
+                Case 8
+                    Dim newFlower As New xFlower(ts)
+                    newFlower.Rotation += _Rotation
+                    newFlower.DisWithStart += _DisWithSP
+                    Me._Shapes.Add(newFlower)
             End Select
         Next
     End Sub

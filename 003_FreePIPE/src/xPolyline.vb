@@ -266,7 +266,7 @@ Public Class xPolyline
                     End If
                 Next
                 If TmpArr.Count > 0 Then
-                    GetPtoMePer = New xPoint(TmpArr(0))
+                    GetPtoMePer = New xPoint(CType(TmpArr(0), xPoint))
                     For i = 1 To TmpArr.Count - 1
                         Dim tmpP As xPoint = TmpArr(i)
                         If tmpP.Distance(Ap) < GetPtoMePer.Distance(Ap) Then
@@ -1175,7 +1175,7 @@ Public Class xPolyline
             Dim TmpJD As xPoint
 
             For i = 0 To _Points.Count - 1
-                TmpJD = New xPoint(_Points(i))
+                TmpJD = New xPoint(CType(_Points(i), xPoint))
                 TmpJD.SetMir(Bp)
                 TmpA.Add(TmpJD)
             Next
@@ -1232,8 +1232,8 @@ Public Class xPolyline
                 Next
             End If
             For i As Long = 0 To _Points.Count - 2
-                Dim Sp As New xPoint(_Points(i))
-                Dim Ep As New xPoint(_Points(i + 1))
+                Dim Sp As New xPoint(CType(_Points(i), xPoint))
+                Dim Ep As New xPoint(CType(_Points(i + 1), xPoint))
                 Dim Bul As Double = _Bulges(i)
                 If Sp.Distance(Ep) > 0 Then
                     If Bul = 0 Then
@@ -1557,7 +1557,7 @@ Public Class xPolyline
 
                     SpEpBulToOffset(ps(0), ps(1), bs(0), Dis)
                 Else
-                    Tmparc = SpandEptoArc(New xPoint(Points(0)), New xPoint(Points(1)), Bulges(0))
+                    Tmparc = SpandEptoArc(New xPoint(CType(Points(0), xPoint)), New xPoint(CType(Points(1), xPoint)), Bulges(0))
                     If Tmparc.R > Dis Then
                         ReDim ps(0 To 1)
                         ReDim bs(0 To 0)
@@ -1583,7 +1583,7 @@ Public Class xPolyline
                         Add2pBulToPsBs(TmpPS, Tmpbul, _
                                        ps, bs, Dis)
                     Else
-                        Tmparc = SpandEptoArc(New xPoint(Points(j)), New xPoint(Points(j + 1)), Bulges(j))
+                        Tmparc = SpandEptoArc(New xPoint(CType(Points(j), xPoint)), New xPoint(CType(Points(j + 1), xPoint)), Bulges(j))
                         If Tmparc.R > Dis Then
                             ReDim TmpPS(0 To 1)
                             TmpPS(0) = Points(j)
@@ -1642,7 +1642,7 @@ Public Class xPolyline
 
                     SpEpBulToOffset(ps(0), ps(1), bs(0), Dis)
                 Else
-                    Tmparc = SpandEptoArc(New xPoint(Points(0)), New xPoint(Points(1)), Bulges(0))
+                    Tmparc = SpandEptoArc(New xPoint(CType(Points(0), xPoint)), New xPoint(CType(Points(1), xPoint)), Bulges(0))
                     If Tmparc.R > Dis Then
                         ReDim ps(0 To 1)
                         ReDim bs(0 To 0)
@@ -1668,7 +1668,7 @@ Public Class xPolyline
                         Add2pBulToPsBs(TmpPS, Tmpbul, _
                                        ps, bs, Dis)
                     Else
-                        Tmparc = SpandEptoArc(New xPoint(Points(j)), New xPoint(Points(j + 1)), Bulges(j))
+                        Tmparc = SpandEptoArc(New xPoint(CType(Points(j), xPoint)), New xPoint(CType(Points(j + 1), xPoint)), Bulges(j))
                         If Tmparc.R > Dis Then
                             ReDim TmpPS(0 To 1)
                             TmpPS(0) = Points(j)

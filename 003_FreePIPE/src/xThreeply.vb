@@ -169,13 +169,13 @@ Public Class xThreeply
         ' xSit, xThreeply and xTrevet are sampled at 20° and other end cuts at 2°, so fewer
         ' points of those three shapes are checked.
         Select Case A_Ec.Type
-            Case ShapeType.SomeSit
+            Case ShapeType.Sit
                 Ec1 = CType(A_Ec, xSit)
                 Ec1Arr = Ec1.OutPutLinesWithBevel(Math.PI / 180 * 20, False)
             Case ShapeType.Threeply
                 Ec2 = CType(A_Ec, xThreeply)
                 Ec1Arr = Ec2.OutPutLinesWithBevel(Math.PI / 180 * 20, False)
-            Case ShapeType.TransiteShape
+            Case ShapeType.Trevet
                 Ec3 = CType(A_Ec, xTrevet)
                 Ec1Arr = Ec3.OutPutLinesWithBevel(Math.PI / 180 * 20, False)
             Case Else
@@ -245,7 +245,7 @@ Public Class xThreeply
             ArrIn = Arr1(1)
 
             Select Case Me.Bevel.Type
-                Case BevelType.AtoB '坡口面为斜面
+                Case BevelType.DynamicBevel '坡口面为斜面
                     Dim bevelang As Double
                     bevelang = Bevel.GetBevelByAng()
                     thisDis = Me.Thickness * Math.Tan(bevelang)
@@ -265,7 +265,7 @@ Public Class xThreeply
                         MinpArr.Add(P1)
                         rArr.Add(InP)
                     Next
-                Case BevelType.Cylinder '坡口面为圆柱面
+                Case BevelType.FixationBevel '坡口面为圆柱面
                     Dim bevelang As Double
                     bevelang = Bevel.GetBevelByAng()
                     thisDis = Me.Thickness * Math.Tan(bevelang)
@@ -282,7 +282,7 @@ Public Class xThreeply
                         MinpArr.Add(P1)
                         rArr.Add(InP)
                     Next
-                Case BevelType.ItoJ '坡口面内圆柱面,外表面为斜面
+                Case BevelType.DynamicBevel_8Point '坡口面内圆柱面,外表面为斜面
                     For i As Long = 0 To ArrOut.Count - 1
                         P1 = ArrOut(i)
                         InP = ArrIn(i)
@@ -434,7 +434,7 @@ Public Class xThreeply
             ArrIn = Arr1(1)
 
             Select Case Me.Bevel.Type
-                Case BevelType.AtoB '坡口面为斜面
+                Case BevelType.DynamicBevel '坡口面为斜面
                     Dim bevelang As Double
                     bevelang = Bevel.GetBevelByAng()
                     thisDis = Me.Thickness * Math.Tan(bevelang)
@@ -449,7 +449,7 @@ Public Class xThreeply
                         MinpArr.Add(P1)
                         rArr.Add(InP)
                     Next
-                Case BevelType.Cylinder '坡口面为圆柱面
+                Case BevelType.FixationBevel '坡口面为圆柱面
                     Dim bevelang As Double
                     bevelang = Bevel.GetBevelByAng()
                     thisDis = Me.Thickness * Math.Tan(bevelang)
@@ -464,7 +464,7 @@ Public Class xThreeply
                         MinpArr.Add(P1)
                         rArr.Add(InP)
                     Next
-                Case BevelType.ItoJ '坡口面内圆柱面,外表面为斜面
+                Case BevelType.DynamicBevel_8Point '坡口面内圆柱面,外表面为斜面
                     For i As Long = 0 To ArrOut.Count - 1
                         P1 = ArrOut(i)
                         InP = ArrIn(i)

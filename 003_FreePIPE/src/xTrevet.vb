@@ -216,7 +216,7 @@ Public Class xTrevet
     End Sub
     Public Overloads Sub Reverse()
         MyBase.Reverse()
-        _OffsetDis *= -1
+        _OffsetDis1 *= -1
     End Sub
     ''' <summary>
     ''' Returns [highest, lowest] Dis over both bevelled lines, or an empty list when there are not
@@ -336,7 +336,7 @@ Public Class xTrevet
             L1 = res(0)
             L2 = res(1)
             Select Case Bevel.Type
-                Case BevelType.InsideOnly
+                Case BevelType.DynamicBevel
                     BevelAng = Bevel.GetBevelByAng(0.0)
                     Beveltan = Math.Tan(BevelAng)
                     ' The outer line is moved axially by wall thickness times the bevel tangent.
@@ -355,7 +355,7 @@ Public Class xTrevet
                         PL1.Add(p2)
                         PL2.Add(p1)
                     Next
-                Case BevelType.OutsideOnly
+                Case BevelType.FixationBevel
                     BevelAng = Bevel.GetBevelByAng(0.0)
                     Beveltan = Math.Tan(BevelAng)
                     Offset_Dis = Thickness * Beveltan
@@ -370,7 +370,7 @@ Public Class xTrevet
                         PL1.Add(p2)
                         PL2.Add(p1)
                     Next
-                Case BevelType.Both
+                Case BevelType.DynamicBevel_8Point
                     For i = 0 To L1.Count - 1
                         p2 = L1(i)
                         p1 = L2(i)
@@ -378,9 +378,9 @@ Public Class xTrevet
                         Beveltan = Math.Tan(BevelAng)
                         Offset_Dis = Thickness * Beveltan
                         If _Director = DirectorType.ToStart Then
-                            p2 = New xPipePoint(p1.Ang, Math.Max(p1.Dis + Offset_Dis, Tp1.Dis + Offset_Dis))
+                            p2 = New xPipePoint(p1.Ang, Math.Max(p1.Dis + Offset_Dis, p2.Dis + Offset_Dis))
                         Else
-                            p2 = New xPipePoint(p1.Ang, Math.Min(p1.Dis - Offset_Dis, Tp1.Dis - Offset_Dis))
+                            p2 = New xPipePoint(p1.Ang, Math.Min(p1.Dis - Offset_Dis, p2.Dis - Offset_Dis))
                         End If
                         PL1.Add(p2)
                         PL2.Add(p1)
