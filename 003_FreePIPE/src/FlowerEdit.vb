@@ -8,6 +8,7 @@ Public Class FlowerEdit
 
 
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
+        NowShape.DisWithStart = Val(DisWithSP.Text) : NowShape.Rotation = Ator(Val(Rotation.Text)) : NowShape.Note = Note.Text
         Me.DialogResult = Windows.Forms.DialogResult.OK
         Me.Close()
     End Sub

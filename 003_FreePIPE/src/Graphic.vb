@@ -1,4 +1,4 @@
-Module Graphic
+Public Module Graphic
 
     '----------------------------------------------------------------------------
     '  dblSet0toPi2 is used to   将角度变为Pi<2*Pi

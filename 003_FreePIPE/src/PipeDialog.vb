@@ -210,6 +210,14 @@ Public Class PipeDialog
                     NowPipe.Shapes.RemoveAt(Index)
                     NowPipe.Shapes.Insert(Index, ps)
                 End If
+            Case 8 '8：花型
+                Dim et As New FlowerEdit
+                et.NowShape = New xFlower(CType(ps, xFlower))
+                If et.ShowDialog(Me) = DialogResult.OK Then
+                    ps = et.NowShape
+                    NowPipe.Shapes.RemoveAt(Index)
+                    NowPipe.Shapes.Insert(Index, ps)
+                End If
         End Select
         FillingPipeShapes()
     End Sub

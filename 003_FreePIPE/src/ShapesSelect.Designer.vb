@@ -206,7 +206,6 @@ Partial Class ShapesSelect
         Me.Flower.SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom
         Me.Flower.TabIndex = 7
         Me.Flower.TabStop = False
-        Me.Flower.Visible = False
         '
         'PictureBox9
         '

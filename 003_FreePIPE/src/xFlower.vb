@@ -186,7 +186,7 @@ Public Class xFlower
                     Op = New xPoint(pzz.X + DisWithStart, pzz.Y, 0)
                     ' The polyline Y value is turned into an angle and wrapped to 0..2PI. X is
                     ' offset along the pipe by DisWithStart.
-                    Dim RTem As Double = pzz.Y / OutDiameter + Rotation
+                    Dim RTem As Double = pzz.Y / OR2 + Rotation
                     RTem = Graphic.Set0toPi2(RTem)
                     ' Both lists get the same coordinates, so the inner and outer paths coincide,
                     ' with no bevel offset.

@@ -1398,10 +1398,10 @@ Public Class xPipe
                     C1 = Ps.OutPutLines(0.03490658503988659, 2)
                 End If
 
-                If C1.Count = 2 Then
+                For K As Integer = 0 To C1.Count - 2 Step 2
                     C2.Add(C1)
-                    LA = C1(0)
-                    LB = C1(1)
+                    LA = C1(K)
+                    LB = C1(K + 1)
                     PP0 = LA(0)
                     PP1 = LB(0)
                     For I = 1 To LA.Count - 1
@@ -1438,7 +1438,7 @@ Public Class xPipe
                         L.Layer = "SHAPE"
                         SA.Add(L)
                     Next
-                End If
+                Next
                 ' Unlike ToCuttingLinesForBlock, a group is added even when no lines came
                 ' back, so Draw3D still empties and inserts that shape's block.
                 LC = New ArrayList
@@ -1649,11 +1649,13 @@ Public Class xPipe
                     Ca = Ps.OutPutLines(0.03490658503988659, 2)
                 End If
 
-                If Ca.Count = 2 Then
+                If Ca.Count >= 2 Then
                     NA = New ArrayList
                     NA.Add(Ps)
-                    Cb = Ca(0)
-                    Cc = Ca(1)
+                    ' A flower gives one outer/inner pair per outline.
+                    For K As Integer = 0 To Ca.Count - 2 Step 2
+                    Cb = Ca(K)
+                    Cc = Ca(K + 1)
                     Lt1 = New ArrayList
                     Lt2 = New ArrayList
                     For Each Mp In Cb
@@ -1693,6 +1695,7 @@ Public Class xPipe
                     Pl.Bulges = Lt2
                     Pl.Layer = "IN"
                     NA.Add(Pl)
+                    Next
                     Lt3.Add(NA)
                 End If
             End If

@@ -1,0 +1,119 @@
+Public Class PipeJobTests
+    Private Const R As Double = 57.15      ' outer radius of a 114.3 x 5 pipe
+    Private Shared ReadOnly None As Double = -1.0E+200
+
+    Public Sub New()
+        If General.MySet Is Nothing Then General.MySet = New xSetting   ' joins and pipe space
+    End Sub
+
+    Private Shared Function P(ByVal X As Double, ByVal Y As Double) As xPoint
+        Return New xPoint(X, Y, 0)
+    End Function
+    Private Shared Function Outer(ByVal S As xEndcut) As List(Of Double)
+        Return CType(S.CreateOutPutLines(PI / 90)(0), ArrayList).Cast(Of xPipePoint).Select(Function(q) q.Dis).ToList()
+    End Function
+
+    <Fact>
+    Public Sub PipeDesign_SavedToAFileAndOpened_KeepsEveryShapeAndDrawsTheFlowerOutlines()
+        ' As PipeDialog does: editors' shapes added, Save writes SaveMe, File > Open reads the
+        ' lines back through FromStrings.
+        Dim Pp As New xPipe("P2", 1, 114.3, 5, 1000, "Q235-A", 1, "")
+        Dim Cut As New xEndcut(114.3, 5, PI / 2, 1000, PI / 6)
+        Cut.Bevel = New xBevel(BevelType.DynamicBevel, D_Bevel_:=PI / 6)
+        Pp.AddShape(Cut)
+        Dim Op As New xOpen(114.3, 5, PI / 2, 500)
+        Op.SetRectangleWithArcForOpen(0, 0, 60, 40, 10)
+        Pp.AddShape(Op)
+        Dim Fl As New xFlower(114.3, 5, PI / 2, 820)
+        Fl.Shapes = New ArrayList From {New xCircle(0, 0, 15).ToPolyline, New xCircle(40, 0, 8).ToPolyline}
+        Pp.AddShape(Fl)
+        Dim FileName As String = IO.Path.GetTempFileName()
+        Pp.SaveMe(FileName)
+        Dim Back As New xPipe()
+        Back.ReadMe(FileName)
+        IO.File.Delete(FileName)
+        Assert.Equal(Pp.ToStrings.Cast(Of String), Back.ToStrings.Cast(Of String))
+        ' The plan view draws an outer and an inner line for each of the flower's outlines, at
+        ' their true size: the 16 mm circle spans 16 mm round the unrolled pipe.
+        Dim Group As ArrayList = Back.ToPolylinesForBlock().Cast(Of ArrayList).Single(Function(g) CType(g(0), xPipeShape).Type = ShapeType.FLower)
+        Assert.Equal(5, Group.Count)
+        Dim Ys = CType(Group(3), xPolyline).Points.Cast(Of xPoint).Select(Function(q) q.Y)
+        Assert.InRange(Ys.Max() - Ys.Min(), 15.8, 16.0)
+    End Sub
+
+    <Fact>
+    Public Sub Mitre_ToPipe_CutsWedgeSegmentsThatNestEndToEnd()
+        ' 60° in 4 segments of R = 3·OD: half steps of 10°, t = 342.9·tan 10° = 60.462.
+        Dim M As New xMitre With {.AllAngle = PI / 3, .NodeQty = 4, .StartLength = 100, .EndLength = 100}
+        Dim Cuts As List(Of xEndcut) = M.ToPipe.Shapes.Cast(Of xEndcut).ToList()
+        Dim t As Double = 342.9 * Tan(PI / 18), Sp As Double = General.MySet.PipeSpace
+        Dim Dis() As Double = {0, 100 + t, 100 + t + Sp, 100 + 3 * t + Sp, 100 + 3 * t + 2 * Sp, 100 + 5 * t + 2 * Sp, 100 + 5 * t + 3 * Sp, 200 + 6 * t + 3 * Sp}
+        Assert.Equal(8, Cuts.Count)
+        For i As Integer = 0 To 7
+            Assert.Equal(Dis(i), Cuts(i).DisWithStart, 6)
+        Next
+        For i As Integer = 0 To 7 Step 2
+            Dim A As List(Of Double) = Outer(Cuts(i)), B As List(Of Double) = Outer(Cuts(i + 1))
+            Dim Len = A.Zip(B, Function(x, y) y - x).ToList()
+            ' Each segment is a wedge: 2·R·tan 10° longer on one side, shorter on the other
+            ' (half that for the end segments, whose other cut is square).
+            Dim Swing As Double = If(i = 0 Or i = 6, 1, 2) * R * Tan(PI / 18)
+            Assert.Equal(Cuts(i + 1).DisWithStart - Cuts(i).DisWithStart + Swing, Len.Max(), 6)
+            Assert.Equal(Cuts(i + 1).DisWithStart - Cuts(i).DisWithStart - Swing, Len.Min(), 6)
+            ' Neighbouring segments' cuts are parallel, one pipe space apart.
+            If i < 6 Then Assert.All(B.Zip(Outer(Cuts(i + 2)), Function(x, y) y - x), Sub(g) Assert.Equal(Sp, g, 9))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub Inters_CrossingSegmentsMeet_ParallelOrShortSegmentsGiveTheSentinel()
+        ' y = x/2 and y = 4 - x meet at (8/3, 4/3).
+        For Each Ip As xPoint In {Graphic.Inters(P(0, 0), P(6, 3), P(1, 3), P(5, -1)), Graphic.Inters1(P(0, 0), P(6, 3), P(1, 3), P(5, -1)),
+                                  Graphic.Inters(P(0, 0), P(2, 1), P(1, 3), P(5, -1), False)}
+            Assert.Equal(8 / 3, Ip.X, 9)
+            Assert.Equal(4 / 3, Ip.Y, 9)
+        Next
+        Assert.Equal(None, Graphic.Inters(P(0, 0), P(2, 1), P(1, 3), P(5, -1)).X)     ' beyond the first segment's end
+        Assert.Equal(None, Graphic.Inters(P(0, 0), P(6, 3), P(0, 1), P(6, 4)).X)      ' parallel
+        Assert.Equal(None, Graphic.Inters1(P(0, 0), P(6, 3), P(0, 1), P(6, 4)).X)
+    End Sub
+
+    <Fact>
+    Public Sub AngleNormalisation_WrapsIntoOneTurn_SetAngtoPi2LeavesRoundingAtTheEnds()
+        Assert.Equal(7 - 2 * PI, Graphic.Set0toPi2(7), 12)
+        Assert.Equal(2 * PI - 1, Graphic.Set0toPi2(-1), 12)
+        Assert.Equal(2 * PI, Graphic.Set0toPi2(2 * PI))                 ' a full turn is kept
+        Assert.Equal(2 * PI - 1, Graphic.SetAngtoPi2(-1), 12)
+        Assert.Equal(-1.0E-16, Graphic.SetAngtoPi2(-1.0E-16))
+        Assert.Equal(2 * PI + 1.0E-16, Graphic.SetAngtoPi2(2 * PI + 1.0E-16))
+    End Sub
+
+    <Fact>
+    Public Sub AddaPolylinetoMe_JoinsPiecesInAnyDirection_GetAreaOfTheJoinedOutline()
+        ' The D outline an opening DXF gives: a 40 x 30 box, a half circle R15 on the right and
+        ' a point 10 out on the left, in pieces, one of them drawn backwards.
+        Dim Pl As xPolyline = New xLine(-20, -15, 20, -15).ToPolyline
+        Assert.True(Pl.AddaPolylinetoMe(New xArc(20, 0, 15, -PI / 2, PI / 2).ToPolyline))
+        Assert.False(Pl.AddaPolylinetoMe(New xLine(50, 50, 60, 60).ToPolyline))     ' touches no end
+        Assert.True(Pl.AddaPolylinetoMe(New xLine(-20, 15, 20, 15).ToPolyline))     ' end to end
+        Assert.False(Pl.ReConfirmClosed())
+        Dim Tip As New xPolyline(New ArrayList From {P(-20, 15), P(-30, 0), P(-20, -15)}, New ArrayList From {0.0, 0.0})
+        Assert.True(Pl.AddaPolylinetoMe(Tip))
+        Assert.True(Pl.ReConfirmClosed())
+        ' Box and point 1200 + 150; the half circle is flattened to chords straying at most
+        ' 0.25 from it: Int(π / (2·acos(14.75/15))) = 8 chords of π/8.
+        Assert.Equal(1350 + 8 * 15 * 15 / 2 * Sin(PI / 8), Pl.GetArea(), 9)
+    End Sub
+
+    <Fact>
+    Public Sub GetBevelByAng_EightPointsInterpolateRoundTheTurn_OtherTypesAreConstant()
+        Dim B As New xBevel(BevelType.DynamicBevel_8Point, 0, 0.1, 0.2, 0.3, 0.4, 0.5, 0.6, 0.7, 0.25, 0.35)
+        Assert.Equal(0.05, B.GetBevelByAng(PI / 8), 12)
+        Assert.Equal(0.6, B.GetBevelByAng(3 * PI / 2), 12)
+        Assert.Equal(0.35, B.GetBevelByAng(-PI / 8), 12)         ' between 315° (0.7) and 0° (0)
+        B.Type = BevelType.DynamicBevel
+        Assert.Equal(0.25, B.GetBevelByAng(1))
+        B.Type = BevelType.FixationBevel
+        Assert.Equal(0.35, B.GetBevelByAng(1))
+    End Sub
+End Class
