@@ -39,7 +39,7 @@ Public Class EditMaterials
 
         Dim CutStyleTable As New DataTable(General.MyLanguage.GetString(3, 4, 4))
         CutStyleTable.Columns.Add("Display", GetType(String))
-        CutStyleTable.Columns.Add("Value", GetType(Integer))
+        CutStyleTable.Columns.Add("Value", GetType(CutStyle))
 
         CutStyleTable.Rows.Add("Oxygen", CutStyle.Oxygen)
         CutStyleTable.Rows.Add("Plasma", CutStyle.Plasma)
@@ -66,15 +66,18 @@ Public Class EditMaterials
         colType.ValueMember = "Value"
         colType.DisplayMember = "Display"
         colType.Name = General.MyLanguage.GetString(3, 4, 4)
-        ' This column is added before the grid is bound. Its DataPropertyName is the table's
-        ' cut-type caption, so the grid binds this drop-down to that field.
-        MaterialsView.Columns.Add(colType)
-
-        MaterialsView.DataSource = NDT
-        ' The combo column shares its Name with the table's cut-type caption, so it can be found
-        ' by that caption. Display index 4 puts it where the cut-type field sits in the table's
-        ' column order.
-        MaterialsView.Columns(General.MyLanguage.GetString(3, 4, 4)).DisplayIndex = 4
+        ' The grid holds the table's columns and values unbound: a bound grid under Mono adds a
+        ' table row on entering its new row and again from the position change that follows.
+        ' The drop-down takes the cut-type column's place.
+        For Each dc As DataColumn In NDT.Columns
+            Dim ci As Integer
+            If dc.ColumnName = colType.Name Then ci = MaterialsView.Columns.Add(colType) Else ci = MaterialsView.Columns.Add(dc.ColumnName, dc.ColumnName)
+            MaterialsView.Columns(ci).ValueType = dc.DataType
+        Next
+        For Each dr As DataRow In NDT.Rows
+            ' The drop-down shows the cut type's name, so its cell holds the CutStyle itself.
+            MaterialsView.Rows(MaterialsView.Rows.Add(dr.ItemArray)).Cells(colType.Name).Value = CType(dr(colType.Name), CutStyle)
+        Next
         MaterialsView.AutoResizeColumns()
         MaterialsView.AllowUserToDeleteRows = True
 
@@ -147,30 +150,31 @@ Public Class EditMaterials
         Return entTable
     End Function
     ''' <summary>
-    ''' Reads the table back by column position 1 to 7, so the column order in ListToTable must not
+    ''' Reads the grid back by column position 1 to 7, so the column order in ListToTable must not
     ''' change. Rows whose name is empty are skipped.
     ''' </summary>
     Private Function TableToList() As ArrayList
         Dim results As New ArrayList
         Me.MaterialsView.EndEdit()
-        Dim rawTable As DataTable = MaterialsView.DataSource
+        Dim rawTable As DataGridViewRowCollection = MaterialsView.Rows
         Try
             Dim i As Long
-            For i = 0 To rawTable.Rows.Count - 1
-                If rawTable.Rows(i)(1) <> "" Then
+            For i = 0 To rawTable.Count - 1
+                If rawTable(i).Cells(1).Value <> "" Then
 
                     ' These constructor values are all overwritten below. Only Note falls back, to
                     ' "", when it can't be read.
                     Dim rawMaterial As New xMaterial("Q235-A", "235", 7.85, CutStyle.All, 235, 410, "")
 
-                    rawMaterial.Name = rawTable.Rows(i)(1)
-                    rawMaterial.Grade = rawTable.Rows(i)(2)
-                    rawMaterial.Density = rawTable.Rows(i)(3)
-                    rawMaterial.CutType = rawTable.Rows(i)(4)
-                    rawMaterial.Yield = rawTable.Rows(i)(5)
-                    rawMaterial.Tensile = rawTable.Rows(i)(6)
+                    rawMaterial.Name = rawTable(i).Cells(1).Value
+                    rawMaterial.Grade = rawTable(i).Cells(2).Value
+                    rawMaterial.Density = rawTable(i).Cells(3).Value
+                    ' Mono's drop-down stores the picked name, .NET's the CutStyle; a new row may have none.
+                    rawMaterial.CutType = [Enum].Parse(GetType(CutStyle), If(rawTable(i).Cells(4).Value, CutStyle.All).ToString)
+                    rawMaterial.Yield = rawTable(i).Cells(5).Value
+                    rawMaterial.Tensile = rawTable(i).Cells(6).Value
                     Try
-                        rawMaterial.Note = rawTable.Rows(i)(7)
+                        rawMaterial.Note = rawTable(i).Cells(7).Value
                     Catch ex As Exception
                         rawMaterial.Note = ""
                     End Try

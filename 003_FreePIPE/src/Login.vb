@@ -14,6 +14,8 @@ Public Class Login
         ElseIf (Me.Gcode.Checked) Then
             MySelect = "Gcode"
         End If
+        ' The operator shown is the one picked, even if the box was never entered.
+        Me.Worker = Me.UserName.Text
 
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Close()
@@ -54,8 +56,7 @@ Public Class Login
     End Sub
 
     Private Sub UserName_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UserName.LostFocus
-        ' Worker changes only when the combo box loses focus, so it keeps "Operator" if the user
-        ' never enters the box.
+        ' Worker changes when the combo box loses focus; OK reads the box again.
         Me.Worker = Me.UserName.Text
     End Sub
 

@@ -95,27 +95,28 @@ Public Class PersonEdit
 
         ' Commits the cell still being edited, so its value is part of the read.
         PersonsView.EndEdit()
-        Dim T As Data.DataTable = CType(PersonsView.DataSource, Data.DataTable)
+        Dim T As DataGridViewRowCollection = PersonsView.Rows
 
         Try
             Dim i As Long
-            For i = 0 To T.Rows.Count - 1
+            For i = 0 To T.Count - 1
                 ' Rows with an empty name are dropped from the saved list. Columns are read by
                 ' position here, so this order must match ListToTable.
-                If T.Rows(i).Item(1) <> "" Then
+                If T(i).Cells(1).Value <> "" Then
                     Dim t1 As New xPerson("", "1980-1-1", SexType.Male, "N/A", "N/A", "N/A", "N/A", "N/A", "N/A", "")
-                    t1.Name = T.Rows(i).Item(1)
-                    t1.Birthday = T.Rows(i).Item(2)
-                    t1.Sex = T.Rows(i).Item(3)
-                    t1.CompanoyName = T.Rows(i).Item(4)
-                    t1.Address = T.Rows(i).Item(5)
-                    t1.Email = T.Rows(i).Item(6)
-                    t1.Fax = T.Rows(i).Item(7)
-                    t1.Telephone = T.Rows(i).Item(8)
+                    t1.Name = T(i).Cells(1).Value
+                    t1.Birthday = T(i).Cells(2).Value
+                    ' Mono's combo stores the picked name, .NET's the SexType; a new row may have none.
+                    t1.Sex = [Enum].Parse(GetType(SexType), If(T(i).Cells(3).Value, SexType.Male).ToString)
+                    t1.CompanoyName = T(i).Cells(4).Value
+                    t1.Address = T(i).Cells(5).Value
+                    t1.Email = T(i).Cells(6).Value
+                    t1.Fax = T(i).Cells(7).Value
+                    t1.Telephone = T(i).Cells(8).Value
                     ' A note that cannot be read becomes an empty string instead of failing the
                     ' whole row.
                     Try
-                        t1.Note = T.Rows(i).Item(9)
+                        t1.Note = T(i).Cells(9).Value
                     Catch exp As Exception
                         t1.Note = ""
                     End Try
@@ -147,13 +148,13 @@ Public Class PersonEdit
             Persons.Add(New xPerson("FreeCAM", "1980-1-1", SexType.Male, "N/A", "N/A", "N/A", "N/A", "N/A", "N/A", ""))
         End If
         NDT = Me.ListToTable()
-        ' The Value numbers are what the combo writes into the sex column of the bound table.
+        ' The Value items are what the combo writes into the sex cell under .NET.
         Dim T As New Data.DataTable(MyLanguage.GetString(4, 4, 4))
         T.Columns.Add("Display", GetType(String))
-        T.Columns.Add("Value", GetType(Integer))
+        T.Columns.Add("Value", GetType(SexType))
 
-        T.Rows.Add("Male", 1)
-        T.Rows.Add("Female", 0)
+        T.Rows.Add("Male", SexType.Male)
+        T.Rows.Add("Female", SexType.Female)
 
         Dim d_combo As New DataGridViewComboBoxColumn
         d_combo.DataPropertyName = MyLanguage.GetString(4, 4, 4)
@@ -163,20 +164,26 @@ Public Class PersonEdit
         d_combo.Name = MyLanguage.GetString(4, 4, 4)
 
 
-        ' These columns are added before DataSource is set, so the matching DataPropertyName binds
-        ' the table's sex and birthday columns to the combo and calendar editors.
-        PersonsView.Columns.Add(d_combo)
-
         Dim d_calendar As New CalendarColumn
         d_calendar.DataPropertyName = MyLanguage.GetString(4, 4, 2)
         d_calendar.Name = MyLanguage.GetString(4, 4, 2)
 
-        PersonsView.Columns.Add(d_calendar)
-
-        PersonsView.DataSource = NDT
-        ' Only the display order changes. Column indexes stay as they were added.
-        PersonsView.Columns(MyLanguage.GetString(4, 4, 2)).DisplayIndex = 3
-        PersonsView.Columns(MyLanguage.GetString(4, 4, 4)).DisplayIndex = 4
+        ' The grid holds the table's columns and values unbound: a bound grid under Mono adds a
+        ' table row on entering its new row and again from the position change that follows.
+        ' The combo and calendar editors take the sex and birthday columns' places.
+        For Each dc As Data.DataColumn In NDT.Columns
+            If dc.ColumnName = d_combo.Name Then
+                PersonsView.Columns.Add(d_combo)
+            ElseIf dc.ColumnName = d_calendar.Name Then
+                PersonsView.Columns.Add(d_calendar)
+            Else
+                PersonsView.Columns(PersonsView.Columns.Add(dc.ColumnName, dc.ColumnName)).ValueType = dc.DataType
+            End If
+        Next
+        For Each dr As Data.DataRow In NDT.Rows
+            ' The combo shows the sex's name, so its cell holds the SexType itself.
+            PersonsView.Rows(PersonsView.Rows.Add(dr.ItemArray)).Cells(d_combo.Name).Value = CType(dr(d_combo.Name), SexType)
+        Next
         PersonsView.AutoResizeColumns()
         PersonsView.AllowUserToDeleteRows = True
 
