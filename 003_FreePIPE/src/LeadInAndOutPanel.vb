@@ -135,7 +135,7 @@ Public Class LeadInAndOutPanel
         End If
     End Sub
 
-    Private Sub LeadInLen_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles LeadInLen.SelectedValueChanged
+    Private Sub LeadInLen_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles LeadInLen.SelectedValueChanged, LeadInLen.TextChanged
         ' Val reads only the leading number, so "12.5.3" gives 12.5 and an empty box gives 0.
         _LeadInLength = Val(LeadInLen.Text)
     End Sub
@@ -147,7 +147,7 @@ Public Class LeadInAndOutPanel
         End If
     End Sub
 
-    Private Sub LeadOutLen_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles LeadOutLen.SelectedValueChanged
+    Private Sub LeadOutLen_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles LeadOutLen.SelectedValueChanged, LeadOutLen.TextChanged
         _LeadOutLength = Val(LeadOutLen.Text)
     End Sub
 

@@ -431,6 +431,7 @@ Public Class PipeGcodeDialog
                 ' The settings panel is hidden while the animation runs. It is shown again after
                 ' the Try block on every exit path, including Escape and exceptions.
                 Me.SplitContainer1.Panel1Collapsed = True
+                DrawBox.BaseControl.Focus()
                 ' The trace starts at the origin with all four axes at zero.
                 StartXYZ = New ArrayList
                 StartXYZ.Add(0.0)
@@ -1156,6 +1157,7 @@ Con1:
             ExitModeCut = False
             If In_Arr.Count > 0 Then
                 Me.SplitContainer1.Panel1Collapsed = True
+                DrawBox.BaseControl.Focus()
                 StartXYZ = New ArrayList
                 StartXYZ.Add(0.0)
                 StartXYZ.Add(0.0)
