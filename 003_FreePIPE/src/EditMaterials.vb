@@ -150,31 +150,31 @@ Public Class EditMaterials
         Return entTable
     End Function
     ''' <summary>
-    ''' Reads the grid back by column position 1 to 7, so the column order in ListToTable must not
+    ''' Reads the table back by column position 1 to 7, so the column order in ListToTable must not
     ''' change. Rows whose name is empty are skipped.
     ''' </summary>
     Private Function TableToList() As ArrayList
         Dim results As New ArrayList
         Me.MaterialsView.EndEdit()
-        Dim rawTable As DataGridViewRowCollection = MaterialsView.Rows
+        ' The grid's rows go through a copy of the table, so its rules hold (see GridToTable).
+        Dim rawTable As DataTable = GridToTable(MaterialsView, NDT)
         Try
             Dim i As Long
-            For i = 0 To rawTable.Count - 1
-                If rawTable(i).Cells(1).Value <> "" Then
+            For i = 0 To rawTable.Rows.Count - 1
+                If rawTable.Rows(i)(1) <> "" Then
 
                     ' These constructor values are all overwritten below. Only Note falls back, to
                     ' "", when it can't be read.
                     Dim rawMaterial As New xMaterial("Q235-A", "235", 7.85, CutStyle.All, 235, 410, "")
 
-                    rawMaterial.Name = rawTable(i).Cells(1).Value
-                    rawMaterial.Grade = rawTable(i).Cells(2).Value
-                    rawMaterial.Density = rawTable(i).Cells(3).Value
-                    ' Mono's drop-down stores the picked name, .NET's the CutStyle; a new row may have none.
-                    rawMaterial.CutType = [Enum].Parse(GetType(CutStyle), If(rawTable(i).Cells(4).Value, CutStyle.All).ToString)
-                    rawMaterial.Yield = rawTable(i).Cells(5).Value
-                    rawMaterial.Tensile = rawTable(i).Cells(6).Value
+                    rawMaterial.Name = rawTable.Rows(i)(1)
+                    rawMaterial.Grade = rawTable.Rows(i)(2)
+                    rawMaterial.Density = rawTable.Rows(i)(3)
+                    rawMaterial.CutType = rawTable.Rows(i)(4)
+                    rawMaterial.Yield = rawTable.Rows(i)(5)
+                    rawMaterial.Tensile = rawTable.Rows(i)(6)
                     Try
-                        rawMaterial.Note = rawTable(i).Cells(7).Value
+                        rawMaterial.Note = rawTable.Rows(i)(7)
                     Catch ex As Exception
                         rawMaterial.Note = ""
                     End Try

@@ -126,6 +126,10 @@ Public Class EndCutEdit
         NowShape.Ang = Ator(90 - Val(Angle.Text))
     End Sub
     '
+    Private Sub Note_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles Note.LostFocus
+        NowShape.Note = Note.Text
+    End Sub
+
     Private Sub MyBevelPanel_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBevelPanel.LostFocus
         NowShape.Bevel = MyBevelPanel.NowBevel
     End Sub

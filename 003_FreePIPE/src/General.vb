@@ -26,6 +26,21 @@ Public Module General
     End Function
 
     ''' <summary>
+    ''' The start-up, before Main shows Login. xSetting reads GetPath() and the language list, and
+    ''' xLanguage reads MySet.Language, so this order must stay. The settings' setters ask their
+    ''' questions in MyLanguage, so the saved values are read again once it is loaded.
+    ''' </summary>
+    Public Sub StartUp()
+        MySet = New xSetting
+        MyLanguage = New xLanguage
+        MySet.ReadMe()
+        ' With no dongle found, the program goes on unlicensed.
+        MyDog = New xSoftLocker
+        LoadMaterails("")
+        LoadPersons("")
+    End Sub
+
+    ''' <summary>
     ''' The program folder, without a trailing separator.
     ''' </summary>
     Public Function GetPath() As String
@@ -199,6 +214,31 @@ Public Module General
         Next
     End Sub
 #End Region
+
+    ''' <summary>
+    ''' The grid's rows, the new row left out, added to an empty copy of Table, so that the table's
+    ''' rules hold as they did for a bound grid: a cell never given a value takes its column's
+    ''' default, and a row the table refuses (a repeated unique name) is left out with the table's
+    ''' message. A name picked in a drop-down is taken as its enum value.
+    ''' </summary>
+    Public Function GridToTable(ByVal View As DataGridView, ByVal Table As DataTable) As DataTable
+        Dim T As DataTable = Table.Clone()
+        For Each Row As DataGridViewRow In View.Rows
+            If Not Row.IsNewRow Then
+                Dim Values(T.Columns.Count - 1) As Object
+                For i As Integer = 0 To Values.Count - 1
+                    Values(i) = Row.Cells(i).Value
+                    If T.Columns(i).DataType.IsEnum AndAlso TypeOf Values(i) Is String Then Values(i) = [Enum].Parse(T.Columns(i).DataType, Values(i))
+                Next
+                Try
+                    T.Rows.Add(Values)
+                Catch ex As Exception
+                    MsgBox(ex.Message)
+                End Try
+            End If
+        Next
+        Return T
+    End Function
 
     ''' <summary>
     ''' No help file ships with the program, so help is the About window.

@@ -27,6 +27,7 @@ Partial Class Main
         Me.NewPipeMenu = New System.Windows.Forms.ToolStripMenuItem()
         Me.OpenPipeMenu = New System.Windows.Forms.ToolStripMenuItem()
         Me.NestMenu = New System.Windows.Forms.ToolStripMenuItem()
+        Me.OpenNestMenu = New System.Windows.Forms.ToolStripMenuItem()
         Me.GcodeMenu = New System.Windows.Forms.ToolStripMenuItem()
         Me.ExitMenu = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolsMenu = New System.Windows.Forms.ToolStripMenuItem()
@@ -61,7 +62,7 @@ Partial Class Main
         '
         'FileMenu
         '
-        Me.FileMenu.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.NewPipeMenu, Me.OpenPipeMenu, Me.NestMenu, Me.GcodeMenu, Me.ExitMenu})
+        Me.FileMenu.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.NewPipeMenu, Me.OpenPipeMenu, Me.NestMenu, Me.OpenNestMenu, Me.GcodeMenu, Me.ExitMenu})
         Me.FileMenu.Name = "FileMenu"
         Me.FileMenu.Text = "File"
         '
@@ -79,6 +80,11 @@ Partial Class Main
         '
         Me.NestMenu.Name = "NestMenu"
         Me.NestMenu.Text = "Nest"
+        '
+        'OpenNestMenu
+        '
+        Me.OpenNestMenu.Name = "OpenNestMenu"
+        Me.OpenNestMenu.Text = "Open Nest"
         '
         'GcodeMenu
         '
@@ -208,6 +214,7 @@ Partial Class Main
     Friend WithEvents NewPipeMenu As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents OpenPipeMenu As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents NestMenu As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OpenNestMenu As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents GcodeMenu As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ExitMenu As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolsMenu As System.Windows.Forms.ToolStripMenuItem

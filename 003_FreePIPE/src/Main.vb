@@ -10,14 +10,7 @@ Public Class Main
     Public Worker As String = "Operator"
 
     Private Sub Main_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ' xSetting reads GetPath() and the language list, and xLanguage reads MySet.Language, so
-        ' this order must stay.
-        MySet = New xSetting
-        MyLanguage = New xLanguage
-        ' With no dongle found, the program goes on unlicensed.
-        MyDog = New xSoftLocker
-        LoadMaterails("")
-        LoadPersons("")
+        StartUp()
         SetLanguage()
 
         Dim lg As New Login
@@ -42,6 +35,7 @@ Public Class Main
         NewPipeMenu.Text = MyLanguage.GetString(1, 1, 1)
         OpenPipeMenu.Text = MyLanguage.GetString(1, 1, 2)
         NestMenu.Text = MyLanguage.GetString(1, 1, 3)
+        OpenNestMenu.Text = MyLanguage.GetString(1, 1, 5)
         GcodeMenu.Text = MyLanguage.GetString(1, 1, 4)
         ExitMenu.Text = MyLanguage.GetString(1, 1, 9)
         ToolsMenu.Text = MyLanguage.GetString(1, 2, 0)
@@ -105,6 +99,19 @@ Public Class Main
         OpenMode("Nest")
     End Sub
 
+    Private Sub OpenNestMenu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenNestMenu.Click
+        Dim nd As New PipeNestDialog
+        nd.NestOpenFile.Filter = MyLanguage.GetString(8, 4, 25)
+        If nd.NestOpenFile.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
+            If nd.ReadNestFile(nd.NestOpenFile.FileName) Then
+                ShowChild(nd)
+                ' PipeNestDialog saves to the path in its title, which its Load sets first.
+                nd.Text = nd.NestOpenFile.FileName
+                nd.ContinueNest_Click(sender, e)
+            End If
+        End If
+    End Sub
+
     Private Sub GcodeMenu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GcodeMenu.Click
         OpenMode("Gcode")
     End Sub
@@ -121,6 +128,7 @@ Public Class Main
         If mt.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
             Dim pd As New PipeDialog
             pd.NowPipe = mt.NowMitre.ToPipe
+            pd.NowPipe.Worker = Worker
             ShowChild(pd)
         End If
     End Sub
@@ -145,6 +153,15 @@ Public Class Main
             MyLanguage = New xLanguage
             SetLanguage()
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Shows or hides the property grid of each open child window that has one.
+    ''' </summary>
+    Private Sub ShowPropertyMenu_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ShowPropertyMenu.CheckedChanged
+        For Each f As Object In Me.MdiChildren
+            If TypeOf f Is PipeDialog OrElse TypeOf f Is PipeNestDialog OrElse TypeOf f Is PipeGcodeDialog Then f.ShowProperty(ShowPropertyMenu.Checked)
+        Next
     End Sub
 
     Private Sub MaterialsMenu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MaterialsMenu.Click

@@ -10,6 +10,9 @@ Public Class MitreEdit
 
 
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
+        ' Under Mono the panel's Leave comes before its box's LostFocus, so the last value typed
+        ' is copied here.
+        PipeDataEdit_Leave(sender, e)
         Me.DialogResult = Windows.Forms.DialogResult.OK
         Me.Close()
     End Sub
@@ -22,7 +25,7 @@ Public Class MitreEdit
     Private Sub MitreEdit_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         SetLanguage()
         Me.PipeDataEdit.SetLanguage()
-        ' The panel edits a separate xPipe. Its values reach NowMitre only in PipeDataEdit_Leave.
+        ' The panel edits a separate xPipe. Its values reach NowMitre in PipeDataEdit_Leave and on OK.
         Me.PipeDataEdit.NowPipe = New xPipe(NowMitre.Name, 1, NowMitre.OutSideDiameter, NowMitre.Thickness, 1000, NowMitre.Material.Name, NowMitre.Quantity, "")
         Me.PipeDataEdit.SetData()
 

@@ -95,28 +95,28 @@ Public Class PersonEdit
 
         ' Commits the cell still being edited, so its value is part of the read.
         PersonsView.EndEdit()
-        Dim T As DataGridViewRowCollection = PersonsView.Rows
+        ' The grid's rows go through a copy of the table, so its rules hold (see GridToTable).
+        Dim T As Data.DataTable = GridToTable(PersonsView, NDT)
 
         Try
             Dim i As Long
-            For i = 0 To T.Count - 1
+            For i = 0 To T.Rows.Count - 1
                 ' Rows with an empty name are dropped from the saved list. Columns are read by
                 ' position here, so this order must match ListToTable.
-                If T(i).Cells(1).Value <> "" Then
+                If T.Rows(i).Item(1) <> "" Then
                     Dim t1 As New xPerson("", "1980-1-1", SexType.Male, "N/A", "N/A", "N/A", "N/A", "N/A", "N/A", "")
-                    t1.Name = T(i).Cells(1).Value
-                    t1.Birthday = T(i).Cells(2).Value
-                    ' Mono's combo stores the picked name, .NET's the SexType; a new row may have none.
-                    t1.Sex = [Enum].Parse(GetType(SexType), If(T(i).Cells(3).Value, SexType.Male).ToString)
-                    t1.CompanoyName = T(i).Cells(4).Value
-                    t1.Address = T(i).Cells(5).Value
-                    t1.Email = T(i).Cells(6).Value
-                    t1.Fax = T(i).Cells(7).Value
-                    t1.Telephone = T(i).Cells(8).Value
+                    t1.Name = T.Rows(i).Item(1)
+                    t1.Birthday = T.Rows(i).Item(2)
+                    t1.Sex = T.Rows(i).Item(3)
+                    t1.CompanoyName = T.Rows(i).Item(4)
+                    t1.Address = T.Rows(i).Item(5)
+                    t1.Email = T.Rows(i).Item(6)
+                    t1.Fax = T.Rows(i).Item(7)
+                    t1.Telephone = T.Rows(i).Item(8)
                     ' A note that cannot be read becomes an empty string instead of failing the
                     ' whole row.
                     Try
-                        t1.Note = T(i).Cells(9).Value
+                        t1.Note = T.Rows(i).Item(9)
                     Catch exp As Exception
                         t1.Note = ""
                     End Try

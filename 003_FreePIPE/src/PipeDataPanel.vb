@@ -299,7 +299,7 @@ Public Class PipeDataPanel
         End If
     End Sub
 
-    Private Sub InDiameter_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles InDiameter.SelectedIndexChanged
+    Private Sub Note_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Note.TextChanged
         NowPipe.Note = Note.Text
     End Sub
 

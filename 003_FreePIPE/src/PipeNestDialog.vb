@@ -708,7 +708,7 @@ Public Class PipeNestDialog
         End If
     End Sub
 
-    Private Sub ContinueNest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Public Sub ContinueNest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         _PipeNests.AutoNest(False)
         NestedList.Nodes.Clear()
         Dim tmpPipeMaterial As xPipeMaterial

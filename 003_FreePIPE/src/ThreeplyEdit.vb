@@ -146,6 +146,10 @@ Public Class ThreeplyEdit
         NowShape.Ang = Ator(Val(Angle.Text))
     End Sub
 
+    Private Sub Note_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles Note.LostFocus
+        NowShape.Note = Note.Text
+    End Sub
+
     Private Sub Angle1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Angle1.KeyPress
         Dim ValidChars As String = "-0123456789." & ChrW(Keys.Back)
 

@@ -61,6 +61,7 @@ Public Class xPipe
         _Material = Np.Material
         _Quantity = Np.Quantity
         Me.Note = Np.Note
+        _Worker = Np.Worker
         _Shapes.Clear()
         Dim E1 As xEndcut
         Dim P1 As xNotch

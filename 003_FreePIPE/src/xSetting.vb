@@ -160,11 +160,12 @@ Public Class xSetting
                 Exit Sub
             End If
             ' Values go through the property setters, so saved values are clamped again and may
-            ' raise message boxes while loading.
+            ' raise message boxes while loading. The language is read first: at the start those
+            ' messages need it, and ReadMe runs again once it is loaded.
+            Language = MyList(6)
             PipeSpace = MyList(0)
             MaxJoinClearance = MyList(4)
             ArrowHeadSize = MyList(5)
-            Language = MyList(6)
             CutSimulateSpeed = MyList(7)
             GcodeNormalSavePath = MyList(8)
             NoShowGcodeTypeNext = (Val(MyList(9)) = 1)

@@ -52,12 +52,15 @@ Public Class NestGcodeTests
         Assert.Equal({"NestB@10"}, Placed(1))
         Dim Remainders = N.SingnPipes.Cast(Of xPipeMaterial).Select(Function(m) Math.Round(m.Length - m.ToPipe.GetMaxp().Dis, 3))
         Assert.Equal({470.0, 1490.0}, Remainders)
-        ' The nest file reads back to the same nest.
+        ' The nest file, opened as File > Open Nest does, gives back the same stock, parts and
+        ' placements, listed.
         Dim NestFile As String = Path.Combine(Path.GetTempPath(), "NestGcodeTests.nest")
         N.SaveMe(NestFile)
-        Dim Back As New xPipeNest
-        Back.ReadMe(NestFile)
-        Assert.Equal(N.ToStrings.Cast(Of String), Back.ToStrings.Cast(Of String))
+        Dim Opened As New PipeNestDialog
+        Assert.True(Opened.ReadNestFile(NestFile))
+        Opened.ContinueNest_Click(Nothing, Nothing)
+        Assert.Equal(N.ToStrings.Cast(Of String), Opened.PipeNests.ToStrings.Cast(Of String))
+        Assert.Equal({3, 1}, Opened.NestedList.Nodes.Cast(Of TreeNode).Select(Function(t) t.Nodes.Count))
         ' The result list of a nested stock holds its parts and their places, and G-code reads it
         ' back as one pipe with every part's cuts.
         Dim Result As New xPipeMaterial

@@ -14,31 +14,92 @@ Public Class PipeJobTests
     End Function
 
     <Fact>
-    Public Sub PipeDesign_SavedToAFileAndOpened_KeepsEveryShapeAndDrawsTheFlowerOutlines()
+    Public Sub PipeDesign_SavedToAFileAndOpened_KeepsEveryShapeAndDrawsTheFlowerOutlinesFromADxf()
         ' As PipeDialog does: editors' shapes added, Save writes SaveMe, File > Open reads the
         ' lines back through FromStrings.
         Dim Pp As New xPipe("P2", 1, 114.3, 5, 1000, "Q235-A", 1, "")
         Dim Cut As New xEndcut(114.3, 5, PI / 2, 1000, PI / 6)
         Cut.Bevel = New xBevel(BevelType.DynamicBevel, D_Bevel_:=PI / 6)
         Pp.AddShape(Cut)
+        Pp.AddShape(New xNotch(114.3, 5, 1, 100, 10, DirectorType.ToStart))
         Dim Op As New xOpen(114.3, 5, PI / 2, 500)
         Op.SetRectangleWithArcForOpen(0, 0, 60, 40, 10)
         Pp.AddShape(Op)
+        Pp.AddShape(New xPenetration(114.3, 5, 1, 300, PenetrationType.Cutin, 60.3, 4, PI / 3, 5))
+        Dim Sit As New xSit(114.3, 5, 0.5, 900, PenetrationType.Penetration, 168.3, 6, PI / 4, 3)
+        Sit.Bevel = New xBevel(BevelType.DynamicBevel_8Point, 0.1, 0.2, 0.3, 0.4, 0.5, 0.6, 0.7, 0.1)
+        Pp.AddShape(Sit)
+        Pp.AddShape(New xThreeply(114.3, 5, PI / 2, 950))
+        Pp.AddShape(New xTrevet(114.3, 5, PI / 2, 980))
+        ' The flower's outlines from a DXF, read as FlowerEdit's Update does: a circle R15, a polyline
+        ' of four quarter-circle bulges ending where it starts (a circle R8), and a slot of lines
+        ' and arcs in pieces. Each is found closed, so FlowerEdit asks nothing.
+        Dim Dxf As String = IO.Path.Combine(IO.Path.GetTempPath(), "PipeDesign.dxf")
+        IO.File.WriteAllText(Dxf, String.Join(vbLf, "0", "SECTION", "2", "ENTITIES",
+            "0", "CIRCLE", "8", "0", "10", "0", "20", "0", "40", "15",
+            "0", "LWPOLYLINE", "8", "0", "90", "5", "10", "32", "20", "0", "42", "0.41421356", "10", "40", "20", "-8", "42", "0.41421356",
+            "10", "48", "20", "0", "42", "0.41421356", "10", "40", "20", "8", "42", "0.41421356", "10", "32", "20", "0",
+            "0", "LINE", "8", "0", "10", "60", "20", "-5", "11", "70", "21", "-5",
+            "0", "LINE", "8", "0", "10", "60", "20", "5", "11", "70", "21", "5",
+            "0", "ARC", "8", "0", "10", "70", "20", "0", "40", "5", "50", "270", "51", "90",
+            "0", "ARC", "8", "0", "10", "60", "20", "0", "40", "5", "50", "90", "51", "270",
+            "0", "ENDSEC", "0", "EOF") & vbLf)
+        Dim Fe As New FlowerEdit
+        Fe.FileName.Text = Dxf
         Dim Fl As New xFlower(114.3, 5, PI / 2, 820)
-        Fl.Shapes = New ArrayList From {New xCircle(0, 0, 15).ToPolyline, New xCircle(40, 0, 8).ToPolyline}
+        Using Answers As New MessageAnswer(Windows.Forms.DialogResult.No)
+            Fl.Shapes = Fe.GetPolylineByFile()
+            Assert.Empty(Answers.Titles)
+        End Using
+        IO.File.Delete(Dxf)
+        Assert.Equal(3, Fl.Shapes.Count)
+        Assert.All(Fl.Shapes.Cast(Of xPolyline), Sub(o) Assert.True(o.ReConfirmClosed()))
+        ' The slot: a 10 x 10 box and two half circles R5, each flattened to 4 chords.
+        Assert.Equal(100 + 100 * Sin(PI / 4), CType(Fl.Shapes(2), xPolyline).GetArea(), 9)
         Pp.AddShape(Fl)
         Dim FileName As String = IO.Path.GetTempFileName()
         Pp.SaveMe(FileName)
         Dim Back As New xPipe()
         Back.ReadMe(FileName)
         IO.File.Delete(FileName)
+        Assert.Equal(Types(Pp), Types(Back))
         Assert.Equal(Pp.ToStrings.Cast(Of String), Back.ToStrings.Cast(Of String))
+        ' A copy, and a reversed one, keep every shape.
+        Assert.Equal(Types(Pp.Reverse), Types(New xPipe(Back).Reverse))
+        Assert.Equal(Types(Pp), Types(New xPipe(Back)))
         ' The plan view draws an outer and an inner line for each of the flower's outlines, at
         ' their true size: the 16 mm circle spans 16 mm round the unrolled pipe.
         Dim Group As ArrayList = Back.ToPolylinesForBlock().Cast(Of ArrayList).Single(Function(g) CType(g(0), xPipeShape).Type = ShapeType.FLower)
-        Assert.Equal(5, Group.Count)
+        Assert.Equal(7, Group.Count)
         Dim Ys = CType(Group(3), xPolyline).Points.Cast(Of xPoint).Select(Function(q) q.Y)
         Assert.InRange(Ys.Max() - Ys.Min(), 15.8, 16.0)
+    End Sub
+    Private Shared Function Types(ByVal P As xPipe) As IEnumerable(Of ShapeType)
+        Return P.Shapes.Cast(Of xPipeShape).Select(Function(s) s.Type).ToList()
+    End Function
+
+    <Fact>
+    Public Sub PipeWindow_KeepsTheOperatorAndTheNote_InTheSavedFileAndInThePipeGcodeGets()
+        General.StartUp()
+        Dim Pd As New PipeDialog
+        Pd.NowPipe.Worker = "Li Wei"          ' as Main opens a new pipe after Login
+        Dim FileName As String = IO.Path.GetTempFileName()
+        ' The closing question and G-code's "move to the bottom" question are answered No.
+        Using Answers As New MessageAnswer(Windows.Forms.DialogResult.No)
+            Pd.Show()
+            Pd.PipeDataEdit.Note.Text = "Galvanised"
+            Pd.Text = FileName                  ' Save writes to the file named in the title
+            Pd.Save.PerformClick()
+            Pd.Gcode.PerformClick()
+            Dim Gc As PipeGcodeDialog = Windows.Forms.Application.OpenForms.OfType(Of PipeGcodeDialog).Single()
+            Assert.Equal("Li Wei", Gc.PCode.Pipe.Worker)
+            Gc.Close()
+            Pd.Close()
+        End Using
+        Dim Opened As New PipeDialog
+        Assert.True(Opened.ReadPipeFile(FileName))
+        IO.File.Delete(FileName)
+        Assert.Equal({"Li Wei", "Galvanised"}, {Opened.NowPipe.Worker, Opened.NowPipe.Note})
     End Sub
 
     <Fact>

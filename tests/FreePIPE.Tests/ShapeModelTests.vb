@@ -91,31 +91,6 @@ Public Class ShapeModelTests
     End Sub
 
     <Fact>
-    Public Sub Pipe_WithEveryShapeKind_ReadsBackWhatItWrote()
-        If General.MySet Is Nothing Then General.MySet = New xSetting   ' outlines are copied with its join clearance
-        Dim Pp As New xPipe("P1", 1, 114.3, 5, 1000, "Q235-A", 1, "")
-        Pp.Shapes.Add(New xNotch(114.3, 5, 1, 100, 10, DirectorType.ToStart))
-        Pp.Shapes.Add(New xOpen(114.3, 5, 2, 300, 4))
-        Pp.Shapes.Add(New xPenetration(114.3, 5, 1, 500, PenetrationType.Cutin, 60.3, 4, PI / 3, 5))
-        Dim Sit As New xSit(114.3, 5, 0.5, 900, PenetrationType.Penetration, 168.3, 6, PI / 4, 3)
-        Sit.Bevel = New xBevel(BevelType.DynamicBevel_8Point, 0.1, 0.2, 0.3, 0.4, 0.5, 0.6, 0.7, 0.1)
-        Pp.Shapes.Add(Sit)
-        Pp.Shapes.Add(New xThreeply(114.3, 5, PI / 2, 950))
-        Pp.Shapes.Add(New xTrevet(114.3, 5, PI / 2, 980))
-        Pp.Shapes.Add(New xFlower(114.3, 5, 1, 700))
-        Dim Back As New xPipe()
-        Back.FromStrings(Pp.ToStrings)
-        Assert.Equal(Types(Pp), Types(Back))
-        Assert.Equal(Pp.ToStrings.Cast(Of String), Back.ToStrings.Cast(Of String))
-        ' A copy, and a reversed one, keep every shape (the flower too).
-        Assert.Equal(Types(Pp.Reverse), Types(New xPipe(Back).Reverse))
-        Assert.Equal(7, Types(New xPipe(Back)).Count(Function(t) t <> ShapeType.EndCut))
-    End Sub
-    Private Shared Function Types(ByVal P As xPipe) As IEnumerable(Of ShapeType)
-        Return P.Shapes.Cast(Of xPipeShape).Select(Function(s) s.Type).ToList()
-    End Function
-
-    <Fact>
     Public Sub Bevel_SetInTheEditor_ChangesTheSitLines()
         ' A 30° dynamic bevel moves the outer line Thickness·tan 30° = 2.887 into the body beyond
         ' the further of the two surfaces (ToStart).

@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Windows.Forms
 
 ''' <summary>
 ''' The start-up jobs: settings, language, dongle, materials and operators, as Main_Load joins them,
@@ -12,17 +13,32 @@ Public Class StartJobTests
 
     <Fact>
     Public Sub Start_InMainsOrder_LoadsTheListsAndFindsNoDongle()
-        General.MySet = New xSetting
-        General.MyLanguage = New xLanguage
-        General.MyDog = New xSoftLocker
-        General.LoadMaterails("")
-        General.LoadPersons("")
+        General.StartUp()
         Assert.Equal("FreePIPE", General.MyLanguage.GetString(1, 0, 0))
         Assert.False(General.MyDog.DogCheck())
         Assert.Equal("", General.MyDog.GetStorageString())
         Assert.Equal("Q235-A", CType(General.Materails(0), xMaterial).Name)
         ' Login selects the first operator, so the shipped list has one.
         Assert.Equal("FreeCAM", CType(General.Persons(0), xPerson).Name)
+    End Sub
+
+    <Fact>
+    Public Sub Start_WithASavedSpaceBelowTwo_AsksInTheSavedLanguageAndReadsEveryValue()
+        Dim Shipped As String = File.ReadAllText(DataFile("Setting.sav"))
+        Try
+            File.WriteAllLines(DataFile("Setting.sav"), {"1", "", "", "", "0.5", "20", "English", "250", "", "1"})
+            General.MyLanguage = Nothing
+            ' Yes keeps the value.
+            Using Answers As New MessageAnswer(DialogResult.Yes)
+                General.StartUp()
+                Assert.Equal({"Space Between Parts"}, Answers.Titles)
+            End Using
+            Assert.Equal({1, 0.5, 20, 250}, {MySet.PipeSpace, MySet.MaxJoinClearance, MySet.ArrowHeadSize, MySet.CutSimulateSpeed})
+            Assert.Equal("English", MySet.Language)
+            Assert.True(MySet.NoShowGcodeTypeNext)
+        Finally
+            File.WriteAllText(DataFile("Setting.sav"), Shipped)
+        End Try
     End Sub
 
     <Fact>
@@ -82,6 +98,30 @@ Public Class StartJobTests
             File.Delete(FileName)
             General.Persons = Kept
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub Persons_SavedFromTheGrid_RefuseARepeatedNameAndGiveANewRowTheTableDefaults()
+        Dim Shipped As String = File.ReadAllText(DataFile("Persons.txt"))
+        General.StartUp()
+        Dim Edit As New PersonEdit
+        ' The save question on closing is answered No.
+        Using Answers As New MessageAnswer(DialogResult.No)
+            Try
+                Edit.Show()
+                Edit.PersonsView.Rows(Edit.PersonsView.Rows.Add()).Cells(1).Value = "Li Wei"
+                Edit.PersonsView.Rows(Edit.PersonsView.Rows.Add()).Cells(1).Value = "FreeCAM"
+                Edit.SaveToolStripMenuItem.PerformClick()
+                Assert.Single(Answers.Titles)
+                Assert.Equal({"FreeCAM", "Li Wei"}, General.Persons.Cast(Of xPerson).Select(Function(p) p.Name))
+                General.LoadPersons("")
+                Assert.Equal("Li Wei  ,  1990-01-01  ,  1  ,  EVNELOR  ,    ,    ,    ,    ,  N/A  ,  ", CType(General.Persons(1), xPerson).GetMe())
+                Edit.Close()
+            Finally
+                File.WriteAllText(DataFile("Persons.txt"), Shipped)
+                General.LoadPersons("")
+            End Try
+        End Using
     End Sub
 
     <Fact>

@@ -1,0 +1,26 @@
+Imports System.Windows.Forms
+
+''' <summary>
+''' Answers each message box that the program shows while a test runs, in place of a person, and
+''' keeps the titles it answered.
+''' </summary>
+Public Class MessageAnswer
+    Implements IDisposable
+
+    Public ReadOnly Titles As New List(Of String)
+    Private ReadOnly Answer As New Timer With {.Interval = 200}
+
+    Public Sub New(ByVal Result As DialogResult)
+        AddHandler Answer.Tick, Sub()
+                                    For Each Box As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType().Name = "MessageBoxForm").ToList()
+                                        Titles.Add(Box.Text)
+                                        Box.DialogResult = Result
+                                    Next
+                                End Sub
+        Answer.Start()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Answer.Dispose()
+    End Sub
+End Class
