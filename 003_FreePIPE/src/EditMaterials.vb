@@ -211,6 +211,10 @@ Public Class EditMaterials
     End Sub
 
 
+    Private Sub MaterialsView_CellEndEdit(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles MaterialsView.CellEndEdit
+        SetGridRowDefaults(MaterialsView, e.RowIndex, NDT)
+    End Sub
+
     Private Sub AboutToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AboutToolStripMenuItem.Click
         Dim aboutForm = New About
         aboutForm.Show(Me)

@@ -241,6 +241,20 @@ Public Module General
     End Function
 
     ''' <summary>
+    ''' Called when a cell's edit ends: a row the user has added takes its column's default from
+    ''' Table in each cell that holds no value, as a new row of a bound grid starts. Under Mono the
+    ''' value typed reaches a new row only after that event, so the defaults follow it.
+    ''' </summary>
+    Public Sub SetGridRowDefaults(ByVal View As DataGridView, ByVal RowIndex As Integer, ByVal Table As DataTable)
+        View.BeginInvoke(New Action(Sub()
+                                        If RowIndex >= View.Rows.Count OrElse View.Rows(RowIndex).IsNewRow Then Return
+                                        For Each Cell As DataGridViewCell In View.Rows(RowIndex).Cells
+                                            If Cell.Value Is Nothing AndAlso Not IsDBNull(Table.Columns(Cell.ColumnIndex).DefaultValue) Then Cell.Value = Table.Columns(Cell.ColumnIndex).DefaultValue
+                                        Next
+                                    End Sub))
+    End Sub
+
+    ''' <summary>
     ''' No help file ships with the program, so help is the About window.
     ''' </summary>
     Public Sub HelpShow()

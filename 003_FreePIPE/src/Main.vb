@@ -102,6 +102,7 @@ Public Class Main
     Private Sub OpenNestMenu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenNestMenu.Click
         Dim nd As New PipeNestDialog
         nd.NestOpenFile.Filter = MyLanguage.GetString(8, 4, 25)
+        nd.NestOpenFile.FileName = ""
         If nd.NestOpenFile.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
             If nd.ReadNestFile(nd.NestOpenFile.FileName) Then
                 ShowChild(nd)

@@ -231,6 +231,10 @@ Public Class PersonEdit
         End If
     End Sub
 
+    Private Sub PersonsView_CellEndEdit(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles PersonsView.CellEndEdit
+        SetGridRowDefaults(PersonsView, e.RowIndex, NDT)
+    End Sub
+
     Private Sub AboutToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AboutToolStripMenuItem.Click
         Dim da As New About
         da.ShowDialog()

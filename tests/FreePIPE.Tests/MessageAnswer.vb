@@ -2,7 +2,8 @@ Imports System.Windows.Forms
 
 ''' <summary>
 ''' Answers each message box that the program shows while a test runs, in place of a person, and
-''' keeps the titles it answered.
+''' keeps the titles it answered. Under Mono, where the tests run, a message box is a form
+''' (MessageBoxForm) that the test thread's timer sees while the box waits.
 ''' </summary>
 Public Class MessageAnswer
     Implements IDisposable

@@ -86,15 +86,18 @@ Public Class PipeJobTests
         Dim FileName As String = IO.Path.GetTempFileName()
         ' The closing question and G-code's "move to the bottom" question are answered No.
         Using Answers As New MessageAnswer(Windows.Forms.DialogResult.No)
-            Pd.Show()
-            Pd.PipeDataEdit.Note.Text = "Galvanised"
-            Pd.Text = FileName                  ' Save writes to the file named in the title
-            Pd.Save.PerformClick()
-            Pd.Gcode.PerformClick()
-            Dim Gc As PipeGcodeDialog = Windows.Forms.Application.OpenForms.OfType(Of PipeGcodeDialog).Single()
-            Assert.Equal("Li Wei", Gc.PCode.Pipe.Worker)
-            Gc.Close()
-            Pd.Close()
+            Try
+                Pd.Show()
+                Pd.PipeDataEdit.Note.Text = "Galvanised"
+                Pd.Text = FileName                  ' Save writes to the file named in the title
+                Pd.Save.PerformClick()
+                Pd.Gcode.PerformClick()
+                Assert.Equal("Li Wei", Windows.Forms.Application.OpenForms.OfType(Of PipeGcodeDialog).Single().PCode.Pipe.Worker)
+            Finally
+                For Each F As Windows.Forms.Form In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).ToList()
+                    F.Close()
+                Next
+            End Try
         End Using
         Dim Opened As New PipeDialog
         Assert.True(Opened.ReadPipeFile(FileName))

@@ -116,8 +116,8 @@ Public Class StartJobTests
                 Assert.Equal({"FreeCAM", "Li Wei"}, General.Persons.Cast(Of xPerson).Select(Function(p) p.Name))
                 General.LoadPersons("")
                 Assert.Equal("Li Wei  ,  1990-01-01  ,  1  ,  EVNELOR  ,    ,    ,    ,    ,  N/A  ,  ", CType(General.Persons(1), xPerson).GetMe())
-                Edit.Close()
             Finally
+                Edit.Close()
                 File.WriteAllText(DataFile("Persons.txt"), Shipped)
                 General.LoadPersons("")
             End Try
