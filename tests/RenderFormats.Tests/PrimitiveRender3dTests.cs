@@ -87,6 +87,44 @@ namespace RenderFormats.Tests
             Assert.Equal(2.0, render.Primitives.extents.Right - render.Primitives.extents.Left, 9);
         }
 
+        [Fact]
+        public void PolyfaceFaceWithColorIndexOutsideThePaletteTakesTheCurrentPen()
+        {
+            PrimitiveRender3d render = new PrimitiveRender3d(PrimitiveRender3d.DrawFlags.DrawAll);
+            render.Palette = new vdGdiPenStyles { Program.Red, Program.Blue };
+            render.StartDraw(true);
+            render.PushPenstyle(new vdGdiPenStyle { color = Color.Green });
+            Int32Array faces = new Int32Array();
+            faces.AddRange(CubeFaces);
+            for (int face = 0; face < 6; face++)
+                faces[face * 5 + 4] = face < 2 ? 0 : face < 3 ? 1 : 7;
+            render.DrawPolyface(null, faces, Cube());
+            render.PopPenstyle();
+            render.EndDraw();
+
+            Assert.Equal(4, Count<PrimitiveRender3d.TRIANGLE>(Bucket(render, Color.Red)));
+            Assert.Equal(2, Count<PrimitiveRender3d.TRIANGLE>(Bucket(render, Color.Blue)));
+            Assert.Equal(6, Count<PrimitiveRender3d.TRIANGLE>(Bucket(render, Color.Green)));
+        }
+
+        [Fact]
+        public void ThickStringSideWallsCloseEveryOutline()
+        {
+            PrimitiveRender3d render = new PrimitiveRender3d(PrimitiveRender3d.DrawFlags.DrawAll);
+            render.StartDraw(true);
+            render.DrawString(null, new grTextStyle(FontFamily.GenericSansSerif, 1f) { Thickness = 0.5 }, null, "Hi", null);
+            render.EndDraw();
+
+            // The lower triangle of each wall lies on one outline edge, p1 to p2: in a closed outline
+            // every corner is met by an even number of edges.
+            var walls = render.Primitives.items.SelectMany(b => b.items).OfType<PrimitiveRender3d.TRIANGLE>()
+                .Where(t => t.visibility == 0x4).ToList();
+            Assert.NotEmpty(walls);
+            var corners = walls.SelectMany(t => new[] { t.p1, t.p2 })
+                .GroupBy(p => Math.Round(p.x, 6) + " " + Math.Round(p.y, 6));
+            Assert.All(corners, c => Assert.True(c.Count() % 2 == 0, "open outline at " + c.Key));
+        }
+
         class Lamp : IRenderingLight
         {
             public bool Enable { get { return false; } }

@@ -427,14 +427,14 @@ namespace RenderFormats
                     if (previndex != index)
                     {
                         previndex = index;
-                        if (index == -1)
+                        if (index < 0 || (this.Palette != null && index >= this.Palette.Count))
                         {
                             currentprimitives = primitives;
                         }
                         else if (this.Palette != null)
                         {
-                            // Palette[index] is indexed without a range check, so a color index
-                            // outside the palette is not guarded here.
+                            // A color index outside the palette falls back to the current pen
+                            // above.
                             currentprimitives = GetPrimitiveObjects(this.Palette[index]);
                         }
                     }
@@ -794,7 +794,7 @@ namespace RenderFormats
                         cnt++;
                         // Walks forward over the odd-index points, then backward over the even
                         // ones, to trace the outline of a triangle strip. For 6 points the order
-                        // is 0,1,3,5,4,2.
+                        // is 0,1,3,5,4,2,0.
                         for (j = 1; j < numpoints; j += 2)
                         {
                             tmppoints.Add(pp[j]);
@@ -805,7 +805,7 @@ namespace RenderFormats
                         {//odd number
                             index_last_intersection = index_last_intersection - 1;
                         }
-                        for (j = index_last_intersection; j > 0; j -= 2)
+                        for (j = index_last_intersection; j >= 0; j -= 2)
                         {
                             tmppoints.Add(pp[j]);
                             cnt++;
