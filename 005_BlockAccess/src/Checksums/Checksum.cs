@@ -1,6 +1,6 @@
 using Force.Crc32;
 
-namespace eyhmLkcEO3QnRHLatN
+namespace Checksums
 {
 	internal static class Checksum
 	{

@@ -1,4 +1,4 @@
-namespace eORljsFmKQFowM3yRo
+namespace FaultCodes
 {
 	// The device's 16-bit status words; 0x9000 means the command succeeded.
 	internal enum FaultCode

@@ -22,11 +22,11 @@ namespace HidTransfer
 				return 1L;
 			}
 			byte[] array = (byte[])reply.Clone();
-			if (0L != ePfLmWJ3SIeViNX6vOu.MacProvider.eTHtDtJ5F(array, key, new byte[8]))
+			if (0L != MacProviders.MacProvider.eTHtDtJ5F(array, key, new byte[8]))
 			{
 				return 1L;
 			}
-			short crc = (short)eyhmLkcEO3QnRHLatN.Checksum.Compute(eyhmLkcEO3QnRHLatN.Checksum.ChecksumAlgorithm.Crc32, array, array.Length - 2);
+			short crc = (short)Checksums.Checksum.Compute(Checksums.Checksum.ChecksumAlgorithm.Crc32, array, array.Length - 2);
 			if (array[array.Length - 2] != ByteHelper.HighByte(crc) || array[array.Length - 1] != ByteHelper.LowByte(crc))
 			{
 				return 2L;

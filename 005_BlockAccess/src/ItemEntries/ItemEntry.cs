@@ -3,7 +3,7 @@ using System.IO;
 using Microsoft.Win32.SafeHandles;
 using NativeHid;
 
-namespace eoytgT6A5rfd1XFETt
+namespace ItemEntries
 {
 	// One opened HID device: its handle id, the report stream, the bounds and session key read from it,
 	// and the access mode reached on it.

@@ -8,11 +8,11 @@ namespace ItemSearch
 {
 	internal class ItemSearcher
 	{
-		private List<eoytgT6A5rfd1XFETt.ItemEntry> items;
+		private List<ItemEntries.ItemEntry> items;
 
 		public long SearchItems(uint p, uint q, out long[] r)
 		{
-			string text2 = string.Format(e9o1URJrUckWOEdxvGh.IntegrityChecker.GetString(104), (object)p, (object)q);
+			string text2 = string.Format(Integrity.IntegrityChecker.GetString(104), (object)p, (object)q);
 			Guid zero = NativeMethods.HidGuid();
 			IntPtr intPtr = NativeMethods.SetupDiGetClassDevs(ref zero, null, IntPtr.Zero, 18U);
 			long result;
@@ -29,7 +29,7 @@ namespace ItemSearch
 					string text3 = this.GetDevicePath(intPtr, ref interfaceData);
 					if (text3.IndexOf(text2) >= 0)
 					{
-						eoytgT6A5rfd1XFETt.ItemEntry item = new eoytgT6A5rfd1XFETt.ItemEntry(text3, tickCount++);
+						ItemEntries.ItemEntry item = new ItemEntries.ItemEntry(text3, tickCount++);
 						this.items.Add(item);
 					}
 					num++;
@@ -39,7 +39,7 @@ namespace ItemSearch
 				{
 					r = new long[this.items.Count];
 					int num2 = 0;
-					foreach (eoytgT6A5rfd1XFETt.ItemEntry entry in this.items)
+					foreach (ItemEntries.ItemEntry entry in this.items)
 					{
 						r[num2++] = entry.eXIgI6BlZ();
 					}
@@ -60,7 +60,7 @@ namespace ItemSearch
 
 		public void RemoveItem(long p)
 		{
-			eoytgT6A5rfd1XFETt.ItemEntry entry = this.FindItem(p);
+			ItemEntries.ItemEntry entry = this.FindItem(p);
 			if (entry == null)
 			{
 				return;
@@ -71,7 +71,7 @@ namespace ItemSearch
 
 		public long CloseAll()
 		{
-			foreach (eoytgT6A5rfd1XFETt.ItemEntry entry in this.items)
+			foreach (ItemEntries.ItemEntry entry in this.items)
 			{
 				entry.eBm08DRTJ();
 			}
@@ -81,7 +81,7 @@ namespace ItemSearch
 
 		public long UpdateItem(long p, byte[] q, byte[] r, int s)
 		{
-			eoytgT6A5rfd1XFETt.ItemEntry entry = this.FindItem(p);
+			ItemEntries.ItemEntry entry = this.FindItem(p);
 			if (entry == null)
 			{
 				StatusLog.RecordStatus(ErrorCode.ErrorCode.HandleNotFound);
@@ -103,7 +103,7 @@ namespace ItemSearch
 
 		public long SetBounds(long p, int q, int r, int s, int t)
 		{
-			eoytgT6A5rfd1XFETt.ItemEntry entry = this.FindItem(p);
+			ItemEntries.ItemEntry entry = this.FindItem(p);
 			if (entry == null)
 			{
 				return 1L;
@@ -114,7 +114,7 @@ namespace ItemSearch
 
 		public long GetBounds(long p, ref int q, ref int r, ref int s, ref int t)
 		{
-			eoytgT6A5rfd1XFETt.ItemEntry entry = this.FindItem(p);
+			ItemEntries.ItemEntry entry = this.FindItem(p);
 			if (entry == null)
 			{
 				return 1L;
@@ -125,7 +125,7 @@ namespace ItemSearch
 
 		public long SetData(long p, byte[] q)
 		{
-			eoytgT6A5rfd1XFETt.ItemEntry entry = this.FindItem(p);
+			ItemEntries.ItemEntry entry = this.FindItem(p);
 			if (entry == null)
 			{
 				return 1L;
@@ -136,7 +136,7 @@ namespace ItemSearch
 
 		public byte[] GetData(long p)
 		{
-			eoytgT6A5rfd1XFETt.ItemEntry entry = this.FindItem(p);
+			ItemEntries.ItemEntry entry = this.FindItem(p);
 			if (entry != null)
 			{
 				return entry.eHY4mlqwg();
@@ -146,7 +146,7 @@ namespace ItemSearch
 
 		public long SetMode(long p, SessionModes.AccessMode mode)
 		{
-			eoytgT6A5rfd1XFETt.ItemEntry entry = this.FindItem(p);
+			ItemEntries.ItemEntry entry = this.FindItem(p);
 			if (entry == null)
 			{
 				return 1L;
@@ -157,7 +157,7 @@ namespace ItemSearch
 
 		public long CheckLimit(long p, SessionModes.AccessMode q)
 		{
-			eoytgT6A5rfd1XFETt.ItemEntry entry = this.FindItem(p);
+			ItemEntries.ItemEntry entry = this.FindItem(p);
 			if (entry == null)
 			{
 				StatusLog.RecordStatus(ErrorCode.ErrorCode.HandleNotFound);
@@ -193,15 +193,15 @@ namespace ItemSearch
 			return null;
 		}
 
-		private eoytgT6A5rfd1XFETt.ItemEntry FindItem(long p)
+		private ItemEntries.ItemEntry FindItem(long p)
 		{
 			if (p == 0L)
 			{
 				StatusLog.RecordStatus(ErrorCode.ErrorCode.InvalidHandle);
 				return null;
 			}
-			eoytgT6A5rfd1XFETt.ItemEntry result;
-			foreach (eoytgT6A5rfd1XFETt.ItemEntry entry in this.items)
+			ItemEntries.ItemEntry result;
+			foreach (ItemEntries.ItemEntry entry in this.items)
 			{
 				if (entry.eXIgI6BlZ() == p)
 				{
@@ -216,7 +216,7 @@ namespace ItemSearch
 
 		public ItemSearcher()
 		{
-			this.items = new List<eoytgT6A5rfd1XFETt.ItemEntry>();
+			this.items = new List<ItemEntries.ItemEntry>();
 		}
 	}
 }

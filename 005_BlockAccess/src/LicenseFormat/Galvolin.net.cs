@@ -12,8 +12,8 @@ using global::RecordFormat;
 using global::LicenseFormat;
 using global::Galvolin.Net.Utility;
 using global::CardInterface;
-using global::eyhmLkcEO3QnRHLatN;
-using global::e9o1URJrUckWOEdxvGh;
+using global::Checksums;
+using global::Integrity;
 namespace LicenseFormat
 {
 	internal class LicenseBlob

@@ -1,4 +1,4 @@
-namespace ePfLmWJ3SIeViNX6vOu
+namespace MacProviders
 {
 	// Seals and unseals a packet in place: bytes 1.. (byte 0, the session id, stays clear) in 8-byte blocks,
 	// each XORed with the 8-byte key and the previous sealed block. The last sealed block is the MAC.

@@ -107,7 +107,7 @@ namespace RecordFormat
 			num += 4;
 			Array.Copy(this.tail, 0L, array, num, this.tail.Length);
 			num += this.tail.Length;
-			this.checksum = eyhmLkcEO3QnRHLatN.Checksum.Compute(eyhmLkcEO3QnRHLatN.Checksum.ChecksumAlgorithm.Crc32, array, num);
+			this.checksum = Checksums.Checksum.Compute(Checksums.Checksum.ChecksumAlgorithm.Crc32, array, num);
 			Array.Copy(BitConverter.GetBytes(this.checksum), 0L, array, num, 4L);
 			num += 4;
 			Array.Resize<byte>(ref array, num);

@@ -334,189 +334,189 @@ namespace SecureChannel
         {
             try
             {
-                switch ((eORljsFmKQFowM3yRo.FaultCode)((int)fault))
+                switch ((FaultCodes.FaultCode)((int)fault))
                 {
-                    case eORljsFmKQFowM3yRo.FaultCode.Sw6581:
+                    case FaultCodes.FaultCode.Sw6581:
                         {
                             StatusLog.RecordStatus(ErrorCode.ErrorCode.DeviceFault6581);
                         }
                         break;
 
-                    case eORljsFmKQFowM3yRo.FaultCode.Sw6582:
+                    case FaultCodes.FaultCode.Sw6582:
                         {
                             StatusLog.RecordStatus(ErrorCode.ErrorCode.DeviceFault6582);
                         }
                         break;
 
-                    case eORljsFmKQFowM3yRo.FaultCode.Sw6583:
+                    case FaultCodes.FaultCode.Sw6583:
                         {
                             StatusLog.RecordStatus(ErrorCode.ErrorCode.DeviceFault6583);
                         }
                         break;
 
-                    case eORljsFmKQFowM3yRo.FaultCode.Sw6684:
+                    case FaultCodes.FaultCode.Sw6684:
                         {
                             StatusLog.RecordStatus(ErrorCode.ErrorCode.DeviceFault6684);
                         }
                         break;
 
-                    case eORljsFmKQFowM3yRo.FaultCode.Sw6686:
+                    case FaultCodes.FaultCode.Sw6686:
                         {
                             StatusLog.RecordStatus(ErrorCode.ErrorCode.DeviceFault6686);
                         }
                         break;
 
-                    case eORljsFmKQFowM3yRo.FaultCode.Sw6700:
+                    case FaultCodes.FaultCode.Sw6700:
                         {
                             StatusLog.RecordStatus(ErrorCode.ErrorCode.DeviceFault6700);
                         }
                         break;
 
-                    case eORljsFmKQFowM3yRo.FaultCode.Sw6701:
+                    case FaultCodes.FaultCode.Sw6701:
                         {
                             StatusLog.RecordStatus(ErrorCode.ErrorCode.DeviceFault6701);
                         }
                         break;
 
-                    case eORljsFmKQFowM3yRo.FaultCode.Sw6702:
+                    case FaultCodes.FaultCode.Sw6702:
                         {
                             StatusLog.RecordStatus(ErrorCode.ErrorCode.DeviceFault6702);
                         }
                         break;
 
-                    case eORljsFmKQFowM3yRo.FaultCode.Sw6982:
+                    case FaultCodes.FaultCode.Sw6982:
                         {
                             StatusLog.RecordStatus(ErrorCode.ErrorCode.DeviceFault6982);
                         }
                         break;
 
-                    case eORljsFmKQFowM3yRo.FaultCode.Sw6A86:
+                    case FaultCodes.FaultCode.Sw6A86:
                         {
                             StatusLog.RecordStatus(ErrorCode.ErrorCode.DeviceFault6A86);
                         }
                         break;
 
-                    case eORljsFmKQFowM3yRo.FaultCode.Sw6C00:
+                    case FaultCodes.FaultCode.Sw6C00:
                         {
                             StatusLog.RecordStatus(ErrorCode.ErrorCode.DeviceFault6C00);
                         }
                         break;
 
-                    case eORljsFmKQFowM3yRo.FaultCode.Sw6C01:
+                    case FaultCodes.FaultCode.Sw6C01:
                         {
                             StatusLog.RecordStatus(ErrorCode.ErrorCode.DeviceFault6C01);
                         }
                         break;
 
-                    case eORljsFmKQFowM3yRo.FaultCode.Sw6C02:
+                    case FaultCodes.FaultCode.Sw6C02:
                         {
                             StatusLog.RecordStatus(ErrorCode.ErrorCode.DeviceFault6C02);
                         }
                         break;
 
-                    case eORljsFmKQFowM3yRo.FaultCode.Sw6C0B:
+                    case FaultCodes.FaultCode.Sw6C0B:
                         {
                             StatusLog.RecordStatus(ErrorCode.ErrorCode.DeviceFault6C0B);
                         }
                         break;
 
-                    case eORljsFmKQFowM3yRo.FaultCode.Sw6D00:
+                    case FaultCodes.FaultCode.Sw6D00:
                         {
                             StatusLog.RecordStatus(ErrorCode.ErrorCode.DeviceFault6D00);
                         }
                         break;
 
-                    case eORljsFmKQFowM3yRo.FaultCode.Sw6E00:
+                    case FaultCodes.FaultCode.Sw6E00:
                         {
                             StatusLog.RecordStatus(ErrorCode.ErrorCode.DeviceFault6E00);
                         }
                         break;
 
-                    case eORljsFmKQFowM3yRo.FaultCode.Sw6E10:
+                    case FaultCodes.FaultCode.Sw6E10:
                         {
                             StatusLog.RecordStatus(ErrorCode.ErrorCode.DeviceFault6E10);
                         }
                         break;
 
-                    case eORljsFmKQFowM3yRo.FaultCode.Sw6E20:
+                    case FaultCodes.FaultCode.Sw6E20:
                         {
                             StatusLog.RecordStatus(ErrorCode.ErrorCode.DeviceFault6E20);
                         }
                         break;
 
-                    case eORljsFmKQFowM3yRo.FaultCode.Sw6E30:
+                    case FaultCodes.FaultCode.Sw6E30:
                         {
                             StatusLog.RecordStatus(ErrorCode.ErrorCode.DeviceFault6E30);
                         }
                         break;
 
-                    case eORljsFmKQFowM3yRo.FaultCode.Sw6E40:
+                    case FaultCodes.FaultCode.Sw6E40:
                         {
                             StatusLog.RecordStatus(ErrorCode.ErrorCode.DeviceFault6E40);
                         }
                         break;
 
-                    case eORljsFmKQFowM3yRo.FaultCode.Sw6E50:
+                    case FaultCodes.FaultCode.Sw6E50:
                         {
                             StatusLog.RecordStatus(ErrorCode.ErrorCode.DeviceFault6E50);
                         }
                         break;
 
-                    case eORljsFmKQFowM3yRo.FaultCode.Sw6E60:
+                    case FaultCodes.FaultCode.Sw6E60:
                         {
                             StatusLog.RecordStatus(ErrorCode.ErrorCode.DeviceFault6E60);
                         }
                         break;
 
-                    case eORljsFmKQFowM3yRo.FaultCode.Sw6E70:
+                    case FaultCodes.FaultCode.Sw6E70:
                         {
                             StatusLog.RecordStatus(ErrorCode.ErrorCode.DeviceFault6E70);
                         }
                         break;
 
-                    case eORljsFmKQFowM3yRo.FaultCode.Sw6F11:
+                    case FaultCodes.FaultCode.Sw6F11:
                         {
                             StatusLog.RecordStatus(ErrorCode.ErrorCode.DeviceFault6F11);
                         }
                         break;
 
-                    case eORljsFmKQFowM3yRo.FaultCode.Sw7081:
+                    case FaultCodes.FaultCode.Sw7081:
                         {
                             StatusLog.RecordStatus(ErrorCode.ErrorCode.DeviceFault7081);
                         }
                         break;
 
-                    case eORljsFmKQFowM3yRo.FaultCode.Sw7801:
+                    case FaultCodes.FaultCode.Sw7801:
                         {
                             StatusLog.RecordStatus(ErrorCode.ErrorCode.DeviceFault7801);
                         }
                         break;
 
-                    case eORljsFmKQFowM3yRo.FaultCode.Sw7802:
+                    case FaultCodes.FaultCode.Sw7802:
                         {
                             StatusLog.RecordStatus(ErrorCode.ErrorCode.DeviceFault7802);
                         }
                         break;
 
-                    case eORljsFmKQFowM3yRo.FaultCode.Sw8010:
+                    case FaultCodes.FaultCode.Sw8010:
                         {
                             StatusLog.RecordStatus(ErrorCode.ErrorCode.DeviceFault8010);
                         }
                         break;
 
-                    case eORljsFmKQFowM3yRo.FaultCode.Sw8020:
+                    case FaultCodes.FaultCode.Sw8020:
                         {
                             StatusLog.RecordStatus(ErrorCode.ErrorCode.DeviceFault8020);
                         }
                         break;
 
-                    case eORljsFmKQFowM3yRo.FaultCode.Sw8030:
+                    case FaultCodes.FaultCode.Sw8030:
                         {
                             StatusLog.RecordStatus(ErrorCode.ErrorCode.DeviceFault8030);
                         }
                         break;
 
-                    case eORljsFmKQFowM3yRo.FaultCode.Sw9000:
+                    case FaultCodes.FaultCode.Sw9000:
                         {
                             StatusLog.RecordStatus(ErrorCode.ErrorCode.Success);
                         }

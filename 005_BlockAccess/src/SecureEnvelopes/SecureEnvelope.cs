@@ -46,7 +46,7 @@ namespace SecureEnvelopes
 			Array.Copy(array2, 0L, array, (long)num, (long)array2.Length);
 			array[525] = this.nonce[0];
 			array[526] = this.nonce[1];
-			short num2 = (short)eyhmLkcEO3QnRHLatN.Checksum.Compute(eyhmLkcEO3QnRHLatN.Checksum.ChecksumAlgorithm.Crc32, array, array.Length - 2);
+			short num2 = (short)Checksums.Checksum.Compute(Checksums.Checksum.ChecksumAlgorithm.Crc32, array, array.Length - 2);
 			this.checksumBytes[0] = ByteHelper.HighByte(num2);
 			this.checksumBytes[1] = ByteHelper.LowByte(num2);
 			array[527] = this.checksumBytes[0];
@@ -80,7 +80,7 @@ namespace SecureEnvelopes
 		private long SignPacket(byte[] p, byte[] q)
 		{
 			byte[] array = new byte[8];
-			if (0L != ePfLmWJ3SIeViNX6vOu.MacProvider.eScjhWxIo(p, q, array))
+			if (0L != MacProviders.MacProvider.eScjhWxIo(p, q, array))
 			{
 				return 1L;
 			}
@@ -90,7 +90,7 @@ namespace SecureEnvelopes
 		private long CheckPacket(byte[] p, byte[] q)
 		{
 			byte[] array = new byte[8];
-			if (0L != ePfLmWJ3SIeViNX6vOu.MacProvider.eTHtDtJ5F(p, q, array))
+			if (0L != MacProviders.MacProvider.eTHtDtJ5F(p, q, array))
 			{
 				return 1L;
 			}
