@@ -135,7 +135,7 @@ public class BlockAccessTests
 		byte[] request = envelope.Encode(key);
 		Assert.Equal(529, request.Length);
 		Assert.Equal(201, request[0]);
-		MacProviders.MacProvider.eTHtDtJ5F(request, key, new byte[8]);
+		MacProviders.MacProvider.Unseal(request, key, new byte[8]);
 		Assert.Equal(new byte[] { 191, 7, 1, 2, 1, 0, 9, 16, 0 }, request.Skip(1).Take(9));
 		short crc = (short)Checksum.Compute(Checksum.ChecksumAlgorithm.Crc32, request, 527);
 		Assert.Equal(new[] { ByteHelper.HighByte(crc), ByteHelper.LowByte(crc) }, request.Skip(527));
@@ -155,7 +155,7 @@ public class BlockAccessTests
 		short crc = (short)Checksum.Compute(Checksum.ChecksumAlgorithm.Crc32, reply, 527);
 		reply[527] = ByteHelper.HighByte(crc);
 		reply[528] = ByteHelper.LowByte(crc);
-		MacProviders.MacProvider.eScjhWxIo(reply, key, new byte[8]);
+		MacProviders.MacProvider.Seal(reply, key, new byte[8]);
 		HidTransfer.SecureHidDevice device = new HidTransfer.SecureHidDevice();
 		Assert.Equal(0L, device.LoadImage(reply, key));
 		Assert.False(device.IsActive());

@@ -22,7 +22,7 @@ namespace HidTransfer
 				return 1L;
 			}
 			byte[] array = (byte[])reply.Clone();
-			if (0L != MacProviders.MacProvider.eTHtDtJ5F(array, key, new byte[8]))
+			if (0L != MacProviders.MacProvider.Unseal(array, key, new byte[8]))
 			{
 				return 1L;
 			}

@@ -36,14 +36,12 @@ namespace ItemEntries
 			}
 		}
 
-		// handle id
-		public long eXIgI6BlZ()
+		public long GetId()
 		{
 			return this.id;
 		}
 
-		// close
-		public void eBm08DRTJ()
+		public void Close()
 		{
 			if (this.stream != null)
 			{
@@ -53,7 +51,7 @@ namespace ItemEntries
 		}
 
 		// write one request, from data[s]
-		public long eSZqMPJOk(byte[] data, int s)
+		public long Write(byte[] data, int s)
 		{
 			if (this.stream == null)
 			{
@@ -72,7 +70,7 @@ namespace ItemEntries
 		}
 
 		// read one reply, into buffer[s]
-		public long esAsnyxrm(byte[] buffer, int s)
+		public long Read(byte[] buffer, int s)
 		{
 			if (this.stream == null)
 			{
@@ -92,8 +90,7 @@ namespace ItemEntries
 			return 0L;
 		}
 
-		// set bounds
-		public void eGP59N0Ck(int first, int second, int third, int maximum)
+		public void SetBounds(int first, int second, int third, int maximum)
 		{
 			this.first = first;
 			this.second = second;
@@ -101,8 +98,7 @@ namespace ItemEntries
 			this.maximum = maximum;
 		}
 
-		// get bounds
-		public void eWCTEl84A(ref int first, ref int second, ref int third, ref int maximum)
+		public void GetBounds(ref int first, ref int second, ref int third, ref int maximum)
 		{
 			first = this.first;
 			second = this.second;
@@ -110,26 +106,23 @@ namespace ItemEntries
 			maximum = this.maximum;
 		}
 
-		// set session key
-		public void eXVHfVkyA(byte[] data)
+		public void SetSessionKey(byte[] data)
 		{
 			this.sessionKey = data;
 		}
 
-		// session key; null until the handshake
-		public byte[] eHY4mlqwg()
+		// null until the handshake
+		public byte[] GetSessionKey()
 		{
 			return this.sessionKey;
 		}
 
-		// set access mode
-		public void e6JxvAEY5(SessionModes.AccessMode mode)
+		public void SetMode(SessionModes.AccessMode mode)
 		{
 			this.mode = mode;
 		}
 
-		// access mode
-		public SessionModes.AccessMode eYgBhVfIt()
+		public SessionModes.AccessMode GetMode()
 		{
 			return this.mode;
 		}

@@ -41,7 +41,7 @@ namespace ItemSearch
 					int num2 = 0;
 					foreach (ItemEntries.ItemEntry entry in this.items)
 					{
-						r[num2++] = entry.eXIgI6BlZ();
+						r[num2++] = entry.GetId();
 					}
 				}
 				result = (long)this.items.Count;
@@ -65,7 +65,7 @@ namespace ItemSearch
 			{
 				return;
 			}
-			entry.eBm08DRTJ();
+			entry.Close();
 			this.items.Remove(entry);
 		}
 
@@ -73,7 +73,7 @@ namespace ItemSearch
 		{
 			foreach (ItemEntries.ItemEntry entry in this.items)
 			{
-				entry.eBm08DRTJ();
+				entry.Close();
 			}
 			this.items.Clear();
 			return 0L;
@@ -87,12 +87,12 @@ namespace ItemSearch
 				StatusLog.RecordStatus(ErrorCode.ErrorCode.HandleNotFound);
 				return 1L;
 			}
-			if (0L != entry.eSZqMPJOk(q, s))
+			if (0L != entry.Write(q, s))
 			{
 				StatusLog.RecordStatus(ErrorCode.ErrorCode.WriteFailed);
 				return 2L;
 			}
-			if (0L != entry.esAsnyxrm(r, s))
+			if (0L != entry.Read(r, s))
 			{
 				StatusLog.RecordStatus(ErrorCode.ErrorCode.ReadFailed);
 				return 3L;
@@ -108,7 +108,7 @@ namespace ItemSearch
 			{
 				return 1L;
 			}
-			entry.eGP59N0Ck(q, r, s, t);
+			entry.SetBounds(q, r, s, t);
 			return 0L;
 		}
 
@@ -119,7 +119,7 @@ namespace ItemSearch
 			{
 				return 1L;
 			}
-			entry.eWCTEl84A(ref q, ref r, ref s, ref t);
+			entry.GetBounds(ref q, ref r, ref s, ref t);
 			return 0L;
 		}
 
@@ -130,7 +130,7 @@ namespace ItemSearch
 			{
 				return 1L;
 			}
-			entry.eXVHfVkyA(q);
+			entry.SetSessionKey(q);
 			return 0L;
 		}
 
@@ -139,7 +139,7 @@ namespace ItemSearch
 			ItemEntries.ItemEntry entry = this.FindItem(p);
 			if (entry != null)
 			{
-				return entry.eHY4mlqwg();
+				return entry.GetSessionKey();
 			}
 			return null;
 		}
@@ -151,7 +151,7 @@ namespace ItemSearch
 			{
 				return 1L;
 			}
-			entry.e6JxvAEY5(mode);
+			entry.SetMode(mode);
 			return 0L;
 		}
 
@@ -163,7 +163,7 @@ namespace ItemSearch
 				StatusLog.RecordStatus(ErrorCode.ErrorCode.HandleNotFound);
 				return 1L;
 			}
-			if (q > entry.eYgBhVfIt())
+			if (q > entry.GetMode())
 			{
 				StatusLog.RecordStatus(ErrorCode.ErrorCode.ModeNotAllowed);
 				return 2L;
@@ -203,7 +203,7 @@ namespace ItemSearch
 			ItemEntries.ItemEntry result;
 			foreach (ItemEntries.ItemEntry entry in this.items)
 			{
-				if (entry.eXIgI6BlZ() == p)
+				if (entry.GetId() == p)
 				{
 					result = entry;
 					return result;

@@ -4,12 +4,12 @@ namespace MacProviders
 	// each XORed with the 8-byte key and the previous sealed block. The last sealed block is the MAC.
 	internal static class MacProvider
 	{
-		internal static long eScjhWxIo(byte[] packet, byte[] key, byte[] mac8)
+		internal static long Seal(byte[] packet, byte[] key, byte[] mac8)
 		{
 			return MacProvider.Chain(packet, key, mac8, true);
 		}
 
-		internal static long eTHtDtJ5F(byte[] packet, byte[] key, byte[] mac8)
+		internal static long Unseal(byte[] packet, byte[] key, byte[] mac8)
 		{
 			return MacProvider.Chain(packet, key, mac8, false);
 		}

@@ -80,7 +80,7 @@ namespace SecureEnvelopes
 		private long SignPacket(byte[] p, byte[] q)
 		{
 			byte[] array = new byte[8];
-			if (0L != MacProviders.MacProvider.eScjhWxIo(p, q, array))
+			if (0L != MacProviders.MacProvider.Seal(p, q, array))
 			{
 				return 1L;
 			}
@@ -90,7 +90,7 @@ namespace SecureEnvelopes
 		private long CheckPacket(byte[] p, byte[] q)
 		{
 			byte[] array = new byte[8];
-			if (0L != MacProviders.MacProvider.eTHtDtJ5F(p, q, array))
+			if (0L != MacProviders.MacProvider.Unseal(p, q, array))
 			{
 				return 1L;
 			}
