@@ -427,14 +427,13 @@ namespace RenderFormats
                     if (previndex != index)
                     {
                         previndex = index;
+                        // A color index of -1 or outside the palette takes the current pen.
                         if (index < 0 || (this.Palette != null && index >= this.Palette.Count))
                         {
                             currentprimitives = primitives;
                         }
                         else if (this.Palette != null)
                         {
-                            // A color index outside the palette falls back to the current pen
-                            // above.
                             currentprimitives = GetPrimitiveObjects(this.Palette[index]);
                         }
                     }
