@@ -182,9 +182,10 @@ Public Class EditMaterials
                 End If
             Next
         Catch ex As Exception
-            ' After an error, the list holds only the rows converted before it, and Save still
-            ' stores that shorter list.
+            ' After an error, the message is shown and Nothing is returned, so Save keeps the
+            ' stored list.
             MsgBox(ex.Message)
+            Return Nothing
         End Try
 
         Return results
@@ -192,17 +193,21 @@ Public Class EditMaterials
     End Function
 
     Private Sub SaveToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveToolStripMenuItem.Click
-        General.Materails = New ArrayList
         Me.MaterialsView.EndEdit()
-        General.Materails = TableToList()
+        Dim newList As ArrayList = TableToList()
+        If newList Is Nothing Then Return
+        General.Materails = New ArrayList
+        General.Materails = newList
         General.SaveMaterails("")
     End Sub
 
     Private Sub DeleteToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeleteToolStripMenuItem.Click
         ' Only the row of the first selected cell is deleted, whatever else is selected.
+        If MaterialsView.SelectedCells.Count = 0 Then Return
         Dim delRow As Long = MaterialsView.SelectedCells(0).RowIndex
 
         Dim dg As DataGridViewRow = MaterialsView.Rows(delRow)
+        If dg.IsNewRow Then Return
         ' Cell 1 holds the material name shown in the confirmation text.
         If MsgBox(General.MyLanguage.GetString(3, 5, 1) & dg.Cells(1).Value & General.MyLanguage.GetString(3, 5, 2), vbYesNo, General.MyLanguage.GetString(3, 5, 0)) = vbYes Then
             Me.MaterialsView.Rows.RemoveAt(delRow)
