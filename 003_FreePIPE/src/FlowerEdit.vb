@@ -200,9 +200,9 @@ Public Class FlowerEdit
                             Removeline = New ArrayList
                             For Each POLY In NexLst
                                 PLY = CType(POLY, xPolyline)
-                                ' And evaluates both sides, so AddaPolylinetoMe is called even
-                                ' when pline already reports itself closed.
-                                If Not pline.ReConfirmClosed() And pline.AddaPolylinetoMe(PLY) Then
+                                ' AndAlso stops at the first side, so AddaPolylinetoMe is not
+                                ' called once pline already reports itself closed.
+                                If Not pline.ReConfirmClosed() AndAlso pline.AddaPolylinetoMe(PLY) Then
                                     Flag = True
                                     Removeline.Add(PLY)
                                 End If
