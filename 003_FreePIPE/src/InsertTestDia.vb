@@ -15,7 +15,8 @@ Public Class InsertTestDia
     End Sub
 
     Private Sub InsertTestDia_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Rot.Text = Rotation.ToString
+        ' Rotation is kept in radians and the box shows degrees, as Rot_LostFocus reads them.
+        Rot.Text = General.Rtoa(Rotation).ToString
         Dis.Text = Distance.ToString
         Reverse.Checked = Rev
     End Sub
