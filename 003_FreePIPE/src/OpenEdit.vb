@@ -417,10 +417,9 @@ Public Class OpenEdit
                         If Allshapelist.Count > 0 Then
                             Qentity = New ArrayList
                             For Each polyline In Allshapelist
-                                ' And evaluates both operands, so AddaPolylinetoMe is called even
-                                ' when gpolyline already reports closed. A piece counts as added
-                                ' only when both results are true.
-                                If Not gpolyline.ReConfirmClosed() And gpolyline.AddaPolylinetoMe(polyline) Then
+                                ' AndAlso skips AddaPolylinetoMe once gpolyline already reports
+                                ' closed. A piece counts as added only when both results are true.
+                                If Not gpolyline.ReConfirmClosed() AndAlso gpolyline.AddaPolylinetoMe(polyline) Then
                                     Shapeadded = True
                                     Qentity.Add(polyline)
                                 End If
