@@ -126,7 +126,9 @@ Public Class PersonEdit
 
             Next
         Catch exp As Exception
+            ' After an error, Nothing is returned, so the stored list is kept.
             MsgBox(exp.Message)
+            Return Nothing
         End Try
         Return al
     End Function
@@ -191,10 +193,11 @@ Public Class PersonEdit
     End Sub
 
     Private Sub OK_Button_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
-        Persons = New ArrayList
         PersonsView.EndEdit()
-
-        Persons = TableToList()
+        Dim NewList As ArrayList = TableToList()
+        If NewList Is Nothing Then Exit Sub
+        Persons = New ArrayList
+        Persons = NewList
 
         SavePersons("")
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
@@ -208,10 +211,11 @@ Public Class PersonEdit
     End Sub
 
     Private Sub SaveToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveToolStripMenuItem.Click
-        Persons = New ArrayList
         PersonsView.EndEdit()
-
-        Persons = TableToList()
+        Dim NewList As ArrayList = TableToList()
+        If NewList Is Nothing Then Exit Sub
+        Persons = New ArrayList
+        Persons = NewList
 
         SavePersons("")
 
@@ -224,8 +228,10 @@ Public Class PersonEdit
 
     Private Sub DeleteToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeleteToolStripMenuItem.Click
         ' Only the row of the first selected cell is removed, even when several rows are selected.
+        If PersonsView.SelectedCells.Count = 0 Then Exit Sub
         Dim id As Long = PersonsView.SelectedCells(0).RowIndex
         Dim dr As DataGridViewRow = PersonsView.Rows(id)
+        If dr.IsNewRow Then Exit Sub
         If MsgBox(MyLanguage.GetString(4, 5, 1) & dr.Cells(1).Value & MyLanguage.GetString(4, 5, 2), MsgBoxStyle.YesNo, MyLanguage.GetString(4, 5, 0)) = vbYes Then
             PersonsView.Rows.RemoveAt(id)
         End If
