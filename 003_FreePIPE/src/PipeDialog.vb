@@ -149,6 +149,7 @@ Public Class PipeDialog
 
     Private Sub Modify_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Modify.Click
         Dim Index As Integer = PipeShapes.SelectedIndex
+        If Index < 0 Then Exit Sub
         Dim ps As xPipeShape = CType(NowPipe.Shapes(Index), xPipeShape)
         Select Case ps.Type
             Case 1 '1：端头切割
@@ -224,6 +225,7 @@ Public Class PipeDialog
 
     Private Sub Delete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Delete.Click
         Dim Index As Integer = PipeShapes.SelectedIndex
+        If Index < 0 Then Exit Sub
         Dim ps As xPipeShape = CType(NowPipe.Shapes(Index), xPipeShape)
         Dim ret As MsgBoxResult
         ret = MsgBox(MyLanguage.GetString(6, 6, 1) + ps.ToString + MyLanguage.GetString(6, 6, 2), MsgBoxStyle.YesNo, MyLanguage.GetString(6, 6, 0))
