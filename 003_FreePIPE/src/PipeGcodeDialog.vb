@@ -322,6 +322,9 @@ Public Class PipeGcodeDialog
                 ' brought in line with it.
                 If GcodeTypeList.SelectedIndex <> GCTS.SelectGcodeTypeNum Then
                     GcodeTypeList.SelectedIndex = GCTS.SelectGcodeTypeNum
+                    Dim tmpGCtype As New xGcodeType
+                    tmpGCtype.GetDataFromFile(GCTS.SelectGcodeType)
+                    PCode.GCType = tmpGCtype
                 End If
                 If GCTS.KerfWidth <> Val(KerfWidth.Text) Then
                     Me.KerfWidth.Text = Me.GCTS.KerfWidth.ToString
@@ -753,6 +756,8 @@ Public Class PipeGcodeDialog
                     ' At the end of each trace, the torch insert is marked deleted and replaced by
                     ' a new one at the start pose.
                     CuttingTorch_Ins.Deleted = True
+                    StartXYZ.Item(2) = 0.0
+                    StartXYZ.Item(3) = 0.0
                     CuttingTorch_Ins = New VectorDraw.Professional.vdFigures.vdInsert
                     CuttingTorch_Ins.InsertionPoint = New VectorDraw.Geometry.gPoint(0, 0, Z_Val)
                     CuttingTorch_Ins.Block = CuttingTorch
@@ -1019,6 +1024,7 @@ Public Class PipeGcodeDialog
                                             Case 3
                                                 WaitingSet = "G03"
                                         End Select
+                                        tmpShowGcode = ""
                                     Case "X"
 
                                     Case "Y"
@@ -1467,6 +1473,7 @@ Con1:
         ' Rounded to three decimals, so "0.12345" becomes 0.123. Text that is not a number reads
         ' as 0.
         Me.GCTS.KerfWidth = Math.Round(Val(Me.KerfWidth.Text), 3)
+        Me.GCTS.SaveMe()
     End Sub
 
     ''' <summary>
