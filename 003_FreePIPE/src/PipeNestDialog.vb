@@ -732,7 +732,7 @@ Public Class PipeNestDialog
     ''' placed parts.
     ''' </summary>
     Private Sub SaveNested_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveNested.Click
-        If NestedList.Nodes.Count > 0 Then
+        If NestedList.Nodes.Count > 0 AndAlso NestedList.SelectedNode IsNot Nothing Then
             Dim NodeIndex As Integer = NestedList.SelectedNode.Index
             Dim NodeLevel As Integer = NestedList.SelectedNode.Level
             Dim PipeIndex As Integer
@@ -895,6 +895,7 @@ Public Class PipeNestDialog
 
                 If MsgBox(MyLanguage.GetString(8, 4, 61) & Tmp.Name & MyLanguage.GetString(8, 4, 62), MsgBoxStyle.YesNo, MyLanguage.GetString(8, 4, 60)) = MsgBoxResult.Yes Then
                     Tmp = New xPipe(PipePartEdit.NowPipe)
+                    _PipeNests.Pipes(Item) = Tmp
                     SetPipePartListItems()
                 End If
             End If
