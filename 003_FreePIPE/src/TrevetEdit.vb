@@ -39,9 +39,9 @@ Public Class TrevetEdit
         For I = 0 To 360 Step 11.25
             Rotation.Items.Add(I.ToString)
         Next
-        ' Whole degrees only, so a rotation of 33.75 shows as "34", and leaving the box stores
-        ' that rounded value back.
-        Rotation.Text = Math.Round(Rtoa(NowShape.Rotation)).ToString
+        ' Fractional degrees are kept, so a rotation of 33.75 shows as "33.75", and leaving the
+        ' box stores that value back.
+        Rotation.Text = Rtoa(NowShape.Rotation).ToString(Globalization.CultureInfo.InvariantCulture)
 
         Angle.Items.Clear()
         ' 0 to 75 by 5 gives 16 entries. Angle1 and Angle2 use the same list.
