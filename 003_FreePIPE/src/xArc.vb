@@ -409,8 +409,9 @@ Public Class xArc
         Dim Bulge As Double = _Sp.Distance(_Ep)
         MidAp = _Sp.Polar(_Sp.GetAngle(_Ep), Bulge / 2)
         ' Segment area is the sector R²θ/2 minus the triangle of chord times
-        ' centre-to-chord-midpoint over 2. For R = 1 and θ = π/2: 0.785 - 1.414 × 0.707 / 2 =
-        ' 0.285.
+        ' centre-to-chord-midpoint over 2, or plus it when θ exceeds π, where the centre lies
+        ' inside the segment. For R = 1 and θ = π/2: 0.785 - 1.414 × 0.707 / 2 = 0.285.
+        If GetAllAngle() > Math.PI Then Return R ^ 2 * GetAllAngle / 2 + Bulge * Cp.Distance(MidAp) / 2
         Return R ^ 2 * GetAllAngle / 2 - Bulge * Cp.Distance(MidAp) / 2
 
     End Function
