@@ -192,7 +192,7 @@ Public Class xCircle
         Dim Rst As New ArrayList
         ' A chord spanning angle Angi strays at most R*(1 - cos(Angi/2)) from the arc, which is
         ' under Finess. For R = 10, Finess = 0.5: Angi ≈ 0.3176, N = 19.
-        Dim Angi As Double = Acos((R - Finess) / R)
+        Dim Angi As Double = Acos(Max(-1.0, (R - Finess) / R))
         Dim Total As Double = PI * 2
         Dim N As Long = Int(Total / Angi)
         ' Fewer than three points cannot stand for a closed circle.
