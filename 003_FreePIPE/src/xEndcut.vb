@@ -1,4 +1,5 @@
 Imports System.Math
+Imports System.Globalization
 
 Partial Public Class xEndcut
     Inherits xPipeShape
@@ -81,13 +82,13 @@ Partial Public Class xEndcut
         Dim Strs As New ArrayList
         Strs.Add("START_ENDCUT")
         Strs.Add("SHAPE_TYPE:" & Me._Type.ToString)
-        Strs.Add("OUTDIAMETER:" & OutDiameter.ToString)
-        Strs.Add("THICKNESS:" & Thickness.ToString)
-        Strs.Add("ROTATION:" & Rotation.ToString)
-        Strs.Add("DISTANCE_FROM_SP:" & DisWithStart.ToString)
+        Strs.Add("OUTDIAMETER:" & OutDiameter.ToString(CultureInfo.InvariantCulture))
+        Strs.Add("THICKNESS:" & Thickness.ToString(CultureInfo.InvariantCulture))
+        Strs.Add("ROTATION:" & Rotation.ToString(CultureInfo.InvariantCulture))
+        Strs.Add("DISTANCE_FROM_SP:" & DisWithStart.ToString(CultureInfo.InvariantCulture))
         ' Stored in radians. FromStrings reads it back through the Ang setter, so the ±89° limit
         ' applies on load.
-        Strs.Add("ANGLE:" & _Ang)
+        Strs.Add("ANGLE:" & _Ang.ToString(CultureInfo.InvariantCulture))
 
         Strs.Add("NOTE:" & Note)
 
@@ -147,7 +148,7 @@ Partial Public Class xEndcut
                                 End If
                             Case "NOTE"
                                 If X.Count > 1 Then
-                                    Note = X(1)
+                                    Note = Value.Substring(X(0).Length + 1)
                                 End If
                         End Select
                     Else
@@ -186,14 +187,16 @@ Partial Public Class xEndcut
             For Each xp As xPipePoint In L1
                 If xp.Dis > MaxP.Dis Then
                     MaxP = xp
-                ElseIf xp.Dis < MinP.Dis Then
+                End If
+                If xp.Dis < MinP.Dis Then
                     MinP = xp
                 End If
             Next
             For Each xp As xPipePoint In L2
                 If xp.Dis > MaxP.Dis Then
                     MaxP = xp
-                ElseIf xp.Dis < MinP.Dis Then
+                End If
+                If xp.Dis < MinP.Dis Then
                     MinP = xp
                 End If
             Next
@@ -610,7 +613,7 @@ Partial Public Class xEndcut
         End If
 
         If NewIL.Count > 0 And NewOL.Count > 0 Then
-            TmpLs.Clear()
+            TmpLs = New ArrayList
             TmpLs.Add(NewIL)
             TmpLs.Add(NewOL)
         End If
@@ -751,7 +754,7 @@ Partial Public Class xEndcut
                         R2.Add(O)
                     Next
                 Else
-                    For i = 0 To Iplist.Count - 2
+                    For i = 0 To Oplist.Count - 2
                         Dim OTmp As xPipePoint = Oplist(i)
                         Dim OTmp2 As xPipePoint = Oplist(i + 1)
                         If OTmp.Ang <= ASang And OTmp2.Ang > ASang Then
@@ -1068,7 +1071,7 @@ Partial Public Class xEndcut
             End If
 
         Catch ex As Exception
-
+            R.Clear()
         End Try
         Return R
     End Function
