@@ -226,10 +226,10 @@ Public Class xGcode
                 End If
             End If
         Catch ex As Exception
-
+            Gcodes = New ArrayList
         End Try
-        ' Any exception ends generation, and the caller gets the list as built so far, which may
-        ' be missing its start and end blocks, line numbers and placeholder values.
+        ' Any exception ends generation, and the caller gets an empty list rather than a partial
+        ' program.
         Return Gcodes
     End Function
 
