@@ -71,7 +71,7 @@ Public Class xMitre
     Public ReadOnly Property Angle() As Double
         Get
             If _NodeQty >= 3 Then
-                Return _AllAngle / _NodeQty - 1
+                Return _AllAngle / (_NodeQty - 1)
             Else
                 Return _AllAngle / _NodeQty
             End If
