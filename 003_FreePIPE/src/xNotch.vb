@@ -53,7 +53,7 @@ Public Class xNotch
         Get
             Dim w As ArrayList = New ArrayList
             Dim a As Double
-            Dim C As xCircle = New xCircle(0, 0, OutDiameter / 2 - Thickness)
+            Dim C As xCircle = New xCircle(0, 0, OutDiameter / 2)
             Dim x As Double
             Dim y As Double = _Width / 2
             x = Math.Sqrt(C.R ^ 2 - y ^ 2)
@@ -73,7 +73,7 @@ Public Class xNotch
         Get
             Dim w As ArrayList = New ArrayList
             Dim a As Double
-            Dim C As xCircle = New xCircle(0, 0, OutDiameter / 2 - Thickness)
+            Dim C As xCircle = New xCircle(0, 0, OutDiameter / 2)
             Dim x As Double
             Dim y As Double = _Width / 2
             x = Math.Sqrt(C.R ^ 2 - y ^ 2)
@@ -169,7 +169,7 @@ Public Class xNotch
                                         Case "ToEnd" : Director = DirectorType.ToEnd
                                     End Select
                                 End If
-                            Case "NOTE" : If ss.Count > 1 Then Note = ss(1)
+                            Case "NOTE" : If ss.Count > 1 Then Note = Mid(str, Len("NOTE:") + 1)
                         End Select
                     Else
                         bevelarray.Add(str)
