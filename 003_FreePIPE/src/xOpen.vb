@@ -163,8 +163,8 @@ Public Class xOpen
     Public Function GetMaxpAndMinp() As ArrayList
         Dim Ps As New ArrayList
         ' The ±1e200 starting values are replaced by any real Dis. The result is max then min
-        ' by Dis over both lists, or an empty list when no bevel lines come back. A point that
-        ' raises MaxP is not also tested against MinP.
+        ' by Dis over both lists, or an empty list when no bevel lines come back. Every point
+        ' is tested against both MaxP and MinP.
         Dim MaxP As New xPipePoint(0, -1 * 10 ^ 200)
         Dim MinP As New xPipePoint(0, 1 * 10 ^ 200)
         Dim LinesP As ArrayList = OutPutLinesWithBevel()
@@ -174,14 +174,16 @@ Public Class xOpen
             For Each P As xPipePoint In InP
                 If P.Dis > MaxP.Dis Then
                     MaxP = P
-                ElseIf P.Dis < MinP.Dis Then
+                End If
+                If P.Dis < MinP.Dis Then
                     MinP = P
                 End If
             Next
             For Each P As xPipePoint In ExP
                 If P.Dis > MaxP.Dis Then
                     MaxP = P
-                ElseIf P.Dis < MinP.Dis Then
+                End If
+                If P.Dis < MinP.Dis Then
                     MinP = P
                 End If
             Next
@@ -257,7 +259,7 @@ Public Class xOpen
                             Case "OFFSET"
                                 If StrSplit.Count > 1 Then _OffsetDis = Val(StrSplit(1))
                             Case "NOTE"
-                                If StrSplit.Count > 1 Then Note = StrSplit(1)
+                                If StrSplit.Count > 1 Then Note = Mid(Str, Len("NOTE:") + 1)
                         End Select
                     Else
                         Pl_Strs.Add(Str)
@@ -392,9 +394,9 @@ Public Class xOpen
         Dim NewP As New xPipePoint(0, 0)
         If Shape.Points.Count > 1 Then
             _Shape.GetMaxpAndMinp(OutP, InP)
-            ' The outline's extreme heights plus the offset must stay within OD/2 - Thickness.
+            ' The outline's extreme heights minus the offset must stay within OD/2 - Thickness.
             ' Otherwise a message is shown and both lists come back empty.
-            If Math.Abs(_OffsetDis + OutP.Y) > OutDiameter / 2 - Thickness Or Math.Abs(_OffsetDis + InP.Y) > OutDiameter / 2 - Thickness Then
+            If Math.Abs(OutP.Y - _OffsetDis) > OutDiameter / 2 - Thickness Or Math.Abs(InP.Y - _OffsetDis) > OutDiameter / 2 - Thickness Then
                 MsgBox(MyLanguage.GetString(7, 3, 71), , MyLanguage.GetString(7, 3, 70))
             Else
                 Dim Ps As ArrayList = _Shape.GetSplitPoints(Stp)
@@ -746,7 +748,7 @@ Public Class xOpen
                 End If
             End If
         Catch ex As Exception
-
+            Gcodes.Clear()
         End Try
         Return Gcodes
     End Function
