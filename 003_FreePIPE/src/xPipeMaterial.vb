@@ -42,8 +42,11 @@ Public Class xPipeMaterial
         _Quantity = Npm.Quantity
         Note = Npm.Note
         _Pipes.Clear()
-        For Each pp1 As xPipe In Npm.Pipes
-            _Pipes.Add(New xPipe(pp1))
+        For Each pp1 As xPipeInsert In Npm.Pipes
+            Dim Npi As New xPipeInsert
+            Npi.FromStrings(pp1.ToStrings(False))
+            Npi.BasePipe = pp1.BasePipe
+            _Pipes.Add(Npi)
         Next
     End Sub
 
@@ -406,7 +409,7 @@ Public Class xPipeMaterial
                     ' Key lines are read only while no block is open. Marker lines such as
                     ' START_NESTED_PIPES land here and match no key, so they are ignored.
                     If Typ = "" Then
-                        ' A note containing ":" keeps only the text before its second colon.
+                        ' Values are split at colons; a note keeps all text after its key.
                         Dim Rval As String() = Split(St, ":")
                         Select Case Rval(0)
                             Case "OUTDIAMETER"
@@ -436,7 +439,7 @@ Public Class xPipeMaterial
                                 End If
                             Case "NOTE"
                                 If Rval.Count > 1 Then
-                                    Note = Rval(1)
+                                    Note = St.Substring(5)
                                 End If
                         End Select
                     Else
