@@ -225,9 +225,9 @@ Partial Public Class xPoint
             ' Rotating by minus the line's angle lays the mirror line flat through Sp, so the next
             ' line can mirror across a horizontal line. The rotation back afterwards must use the
             ' same angle.
-            p2 = p2.Rotation(Sp, ang * -1)
+            p2.Rotation(Sp, ang * -1)
             p2.Y = Sp.Y * 2 - p2.Y
-            p2 = p2.Rotation(Sp, ang)
+            p2.Rotation(Sp, ang)
         Catch ex As Exception
 
         End Try
