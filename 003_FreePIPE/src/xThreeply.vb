@@ -72,12 +72,12 @@ Public Class xThreeply
         Dim Strs As New ArrayList
         Strs.Add("START_THREEPLY")
         Strs.Add("SHAPE_TYPE:" & CType(Me._Type, ShapeType).ToString)
-        Strs.Add("OUTDIAMETER:" & Me.OutDiameter.ToString)
-        Strs.Add("THICKNESS:" & Me.Thickness.ToString)
-        Strs.Add("ROTATION:" & Me.Rotation.ToString)
-        Strs.Add("DISTANCE_FROM_SP:" & Me.DisWithStart.ToString)
-        Strs.Add("ANGLE:" & Me._Ang)
-        Strs.Add("ANGLE1:" & Me._Ang1)
+        Strs.Add("OUTDIAMETER:" & Me.OutDiameter.ToString(System.Globalization.CultureInfo.InvariantCulture))
+        Strs.Add("THICKNESS:" & Me.Thickness.ToString(System.Globalization.CultureInfo.InvariantCulture))
+        Strs.Add("ROTATION:" & Me.Rotation.ToString(System.Globalization.CultureInfo.InvariantCulture))
+        Strs.Add("DISTANCE_FROM_SP:" & Me.DisWithStart.ToString(System.Globalization.CultureInfo.InvariantCulture))
+        Strs.Add("ANGLE:" & Me._Ang.ToString(System.Globalization.CultureInfo.InvariantCulture))
+        Strs.Add("ANGLE1:" & Me._Ang1.ToString(System.Globalization.CultureInfo.InvariantCulture))
         Strs.Add("NOTE:" & Me.Note)
         Strs.AddRange(Me.Bevel.ToStrings)
         Strs.Add("END_THREEPLY")
@@ -115,7 +115,7 @@ Public Class xThreeply
                             Case "DISTANCE_FROM_SP" : If Parts.Count > 1 Then Me.DisWithStart = Val(Parts(1))
                             Case "ANGLE" : If Parts.Count > 1 Then Me.Ang = Val(Parts(1))
                             Case "ANGLE1" : If Parts.Count > 1 Then Me.Ang1 = Val(Parts(1))
-                            Case "NOTE" : If Parts.Count > 1 Then Me.Note = Parts(1)
+                            Case "NOTE" : If Parts.Count > 1 Then Me.Note = Mid(Str, Len("NOTE:") + 1)
                         End Select
                     Else
                         TmpStrs.Add(Str)
@@ -139,14 +139,16 @@ Public Class xThreeply
             For Each p As xPipePoint In arr0
                 If p.Dis > Maxp.Dis Then
                     Maxp = p
-                ElseIf p.Dis < minp.Dis Then
+                End If
+                If p.Dis < minp.Dis Then
                     minp = p
                 End If
             Next
             For Each p As xPipePoint In arr1
                 If p.Dis > Maxp.Dis Then
                     Maxp = p
-                ElseIf p.Dis < minp.Dis Then
+                End If
+                If p.Dis < minp.Dis Then
                     minp = p
                 End If
             Next
@@ -484,7 +486,7 @@ Public Class xThreeply
         End If
         '处理最小高度，过小的点从关系计算中排除
         If MinpArr.Count > 0 And rArr.Count > 0 Then
-            Arr1.Clear()
+            Arr1 = New ArrayList
             Arr1.Add(MinpArr)
             Arr1.Add(rArr)
         End If
@@ -751,10 +753,11 @@ Public Class xThreeply
                 Next
                 Rs.AddRange(Gt.CuttingToolsOFF)
                 ' NowP moves to the last emitted point. An exception ends output silently, and
-                ' Rs holds the lines made so far.
+                ' Rs comes back empty.
                 NowP = OutP
             End If
         Catch ex As Exception
+            Rs.Clear()
         End Try
         Return Rs
     End Function
