@@ -130,7 +130,7 @@ Public Class xFlower
                 Case Else
                     If IsWork = "" Then
                         ' Split on ":" puts the key in strs2(0) and the value in strs2(1). Any
-                        ' further colon-separated parts are ignored.
+                        ' further colon-separated parts are ignored, except in a note.
                         Dim strs2() As String = Split(Str, ":")
                         Select Case strs2(0)
                             Case "SHAPE_TYPE"
@@ -146,7 +146,7 @@ Public Class xFlower
                             Case "DISTANCE_FROM_SP"
                                 If strs2.Count > 1 Then DisWithStart = Val(strs2(1))
                             Case "NOTE"
-                                If strs2.Count > 1 Then Note = strs2(1)
+                                If strs2.Count > 1 Then Note = Mid(Str, Len("NOTE:") + 1)
                         End Select
                     Else
                         Slist.Add(Str)

@@ -149,7 +149,7 @@ Public Class xPenetration
                                         Case "Sit" : _CutType = PenetrationType.Sit
                                         Case "Penetration" : _CutType = PenetrationType.Penetration
                                     End Select
-                                Case "NOTE" : Note = X(1)
+                                Case "NOTE" : Note = Mid(Str, Len("NOTE:") + 1)
                             End Select
                         End If
                     Else

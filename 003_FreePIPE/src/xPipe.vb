@@ -679,7 +679,7 @@ Public Class xPipe
                             Case "WORKER"
                                 If Sp.Count > 1 Then _Worker = (Sp(1))
                             Case "NOTE"
-                                If Sp.Count > 1 Then Note = Sp(1)
+                                If Sp.Count > 1 Then Note = Mid(S, Len("NOTE:") + 1)
                         End Select
                     Else
                         SA1.Add(S)

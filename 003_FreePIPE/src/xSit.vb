@@ -158,7 +158,7 @@ Public Class xSit
                                         Case "Sit" : CutType = PenetrationType.Sit
                                         Case "Penetration" : CutType = PenetrationType.Penetration
                                     End Select
-                                Case "NOTE" : Note = X(1)
+                                Case "NOTE" : Note = Mid(Str, Len("NOTE:") + 1)
                             End Select
                         End If
                     Else

@@ -204,9 +204,8 @@ Public Class xTrevet
                             Case "ANGLE2"
                                 If infors.Count > 1 Then Ang2 = Val(infors(1))
                             Case "NOTE"
-                                ' The line is split on every colon, so a note keeps only its text
-                                ' up to the next colon.
-                                If infors.Count > 1 Then Note = infors(1)
+                                ' A note keeps all the text after its key, colons included.
+                                If infors.Count > 1 Then Note = Mid(str, Len("NOTE:") + 1)
                         End Select
                     Else
                         Bevelstrs.Add(str)
