@@ -80,17 +80,18 @@ Public Class xFlower
             Dim ls0 As ArrayList = Ls2(0)
             Dim ls1 As ArrayList = Ls2(1)
             For Each pt As xPipePoint In ls0
-                ' With ElseIf, a point that raises the maximum is not tested against the minimum.
                 If pt.Dis > MaxPt.Dis Then
                     MaxPt = pt
-                ElseIf pt.Dis < MinPt.Dis Then
+                End If
+                If pt.Dis < MinPt.Dis Then
                     MinPt = pt
                 End If
             Next
             For Each pt As xPipePoint In ls1
                 If pt.Dis > MaxPt.Dis Then
                     MaxPt = pt
-                ElseIf pt.Dis < MinPt.Dis Then
+                End If
+                If pt.Dis < MinPt.Dis Then
                     MinPt = pt
                 End If
             Next

@@ -233,14 +233,16 @@ Public Class xTrevet
             For Each obj As xPipePoint In Res1
                 If obj.Dis > MaxP.Dis Then
                     MaxP = obj
-                ElseIf obj.Dis < MinP.Dis Then
+                End If
+                If obj.Dis < MinP.Dis Then
                     MinP = obj
                 End If
             Next
             For Each obj As xPipePoint In Res2
                 If obj.Dis > MaxP.Dis Then
                     MaxP = obj
-                ElseIf obj.Dis < MinP.Dis Then
+                End If
+                If obj.Dis < MinP.Dis Then
                     MinP = obj
                 End If
             Next
