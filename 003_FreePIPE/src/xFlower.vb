@@ -506,7 +506,7 @@ Public Class xFlower
                 Next B
             End If
         Catch ex As Exception
-
+            Gcs.Clear()
         End Try
         Return Gcs
     End Function

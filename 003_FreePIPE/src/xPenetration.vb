@@ -268,7 +268,7 @@ Public Class xPenetration
 
     ''' <summary>
     ''' G-code for the hole, with the rows of CuttingNums, the signs, the limits and the feed factor
-    ''' handled as xEndcut.GetGcodes and xOpen.GetGcodes do. Errors end with the code made so far.
+    ''' handled as xEndcut.GetGcodes and xOpen.GetGcodes do. An error gives no code.
     ''' </summary>
     Public Shadows Function GetGcodes(ByRef NowP As xPipePoint, ByRef Gt As xGcodeType, Optional ByVal LeadInLen As Double = 8, Optional ByVal LeadOutLen As Double = 8, Optional ByVal Spd As Double = 1000, Optional ByVal Offset As Double = 0) As ArrayList
         Dim R As New ArrayList
@@ -299,7 +299,7 @@ Public Class xPenetration
             R.AddRange(Gt.CuttingToolsOFF)
             NowP = OP
         Catch ex As Exception
-
+            R.Clear()
         End Try
         Return R
     End Function

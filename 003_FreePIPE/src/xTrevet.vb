@@ -826,7 +826,7 @@ Public Class xTrevet
 
             End If
         Catch ex As Exception
-
+            res.Clear()
         End Try
 
         Return res
