@@ -31,6 +31,10 @@ Public Module General
     ''' questions in MyLanguage, so the saved values are read again once it is loaded.
     ''' </summary>
     Public Sub StartUp()
+        ' Val reads numbers with a "." in every culture, so numbers are written with one too.
+        Dim Numbers As Globalization.CultureInfo = CType(Threading.Thread.CurrentThread.CurrentCulture.Clone(), Globalization.CultureInfo)
+        Numbers.NumberFormat = Globalization.CultureInfo.InvariantCulture.NumberFormat
+        Threading.Thread.CurrentThread.CurrentCulture = Numbers
         MySet = New xSetting
         MyLanguage = New xLanguage
         MySet.ReadMe()
