@@ -106,6 +106,27 @@ Public Class NestGcodeTests
         Assert.Equal("G00 X0 Y720", Code(Code.Count - 3))   ' back to the start, whole turns
     End Sub
 
+    <Fact>
+    Public Sub Gcode_StartedUnderACultureWritingCommas_WritesItsNumbersWithADot()
+        Dim Culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Try
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+            ' The shipped settings, written with ".", are read without a complaint.
+            Using Answers As New MessageAnswer(DialogResult.OK)
+                General.StartUp()
+                Assert.Empty(Answers.Titles)
+            End Using
+            Dim G As New xGcode
+            G.GCType = New xGcodeType
+            G.GCType.GetDataFromFile(New GcodeDialogSetting().SelectGcodeType)
+            G.Pipe = New xPipe
+            G.Pipe.ReadMe(PipeFile("GcodeB", 2000, 1, PI / 6))
+            Assert.DoesNotContain(G.GetGcode(0.75).Cast(Of String)(), Function(c) c.Contains(","))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = Culture
+        End Try
+    End Sub
+
     Private Shared Function Words(ByVal Line As String) As Dictionary(Of String, Double)
         Return Line.Split(" "c).Skip(1).ToDictionary(Function(w) w.Substring(0, 1), Function(w) Val(w.Substring(1)))
     End Function

@@ -17,16 +17,17 @@ Public Class PipeJobTests
     Public Sub PipeDesign_SavedToAFileAndOpened_KeepsEveryShapeAndDrawsTheFlowerOutlinesFromADxf()
         ' As PipeDialog does: editors' shapes added, Save writes SaveMe, File > Open reads the
         ' lines back through FromStrings.
-        Dim Pp As New xPipe("P2", 1, 114.3, 5, 1000, "Q235-A", 1, "")
-        Dim Cut As New xEndcut(114.3, 5, PI / 2, 1000, PI / 6)
-        Cut.Bevel = New xBevel(BevelType.DynamicBevel, D_Bevel_:=PI / 6)
+        ' Notes keep every colon they hold.
+        Dim Pp As New xPipe("P2", 1, 114.3, 5, 1000, "Q235-A", 1, "Spec: EN 10216")
+        Dim Cut As New xEndcut(114.3, 5, PI / 2, 1000, PI / 6) With {.Note = "Weld: root first"}
+        Cut.Bevel = New xBevel(BevelType.DynamicBevel, D_Bevel_:=PI / 6) With {.Note = "Bevel: 30"}
         Pp.AddShape(Cut)
         Pp.AddShape(New xNotch(114.3, 5, 1, 100, 10, DirectorType.ToStart))
         Dim Op As New xOpen(114.3, 5, PI / 2, 500)
         Op.SetRectangleWithArcForOpen(0, 0, 60, 40, 10)
         Pp.AddShape(Op)
         Pp.AddShape(New xPenetration(114.3, 5, 1, 300, PenetrationType.Cutin, 60.3, 4, PI / 3, 5))
-        Dim Sit As New xSit(114.3, 5, 0.5, 900, PenetrationType.Penetration, 168.3, 6, PI / 4, 3)
+        Dim Sit As New xSit(114.3, 5, 0.5, 900, PenetrationType.Penetration, 168.3, 6, PI / 4, 3) With {.Note = "Branch: DN150"}
         Sit.Bevel = New xBevel(BevelType.DynamicBevel_8Point, 0.1, 0.2, 0.3, 0.4, 0.5, 0.6, 0.7, 0.1)
         Pp.AddShape(Sit)
         Pp.AddShape(New xThreeply(114.3, 5, PI / 2, 950))

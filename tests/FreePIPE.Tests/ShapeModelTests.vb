@@ -101,4 +101,41 @@ Public Class ShapeModelTests
         Dim Far As Double = Max(CType(Plain(0)(0), xPipePoint).Dis, CType(Plain(1)(0), xPipePoint).Dis)
         Assert.Equal(Far + 5 * Tan(PI / 6), CType(Bev(0)(0), xPipePoint).Dis, 9)
     End Sub
+
+    <Fact>
+    Public Sub EndCut_WithTwoNotches_CutsEachAsWideAsTheSlotOnEitherSurface()
+        ' 30 mm slots 30 deep at 90° and 270° in a square cut: each spans ±asin(15 / r) round the
+        ' surface of radius r, the outer line (0) on R and the inner one (1) on Ri, so the lines
+        ' come to hold different numbers of points.
+        Dim Cut As New xEndcut(114.3, 5, PI / 2, 1000, 0)
+        Cut.AddNotchToMe(New xNotch(114.3, 5, PI / 2, 970, 30, DirectorType.ToStart))
+        Cut.AddNotchToMe(New xNotch(114.3, 5, 3 * PI / 2, 970, 30, DirectorType.ToStart))
+        Dim Ls As ArrayList = Cut.OutPutLines(PI / 180)
+        For Each Surface In {(0, R), (1, Ri)}
+            Dim Points As List(Of xPipePoint) = CType(Ls(Surface.Item1), ArrayList).Cast(Of xPipePoint).ToList()
+            Assert.Equal(2 * PI, Points.Last().Ang, 9)                ' each line still runs the whole turn
+            Dim Angs = Points.Where(Function(p) p.Dis = 970).Select(Function(p) p.Ang).ToList()
+            For Each Rot As Double In {PI / 2, 3 * PI / 2}
+                Dim Slot = Angs.Where(Function(a) Abs(a - Rot) < 0.5).ToList()
+                Assert.Equal(Rot - Asin(15 / Surface.Item2), Slot.Min(), 9)
+                Assert.Equal(Rot + Asin(15 / Surface.Item2), Slot.Max(), 9)
+            Next
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub Opening_MovedAcrossThePipe_IsCutWhereItFitsInTheWall_ElseRefused()
+        ' A 40 x 20 rectangle drawn 20 to 40 across, moved back by an offset of 30, spans -10 to
+        ' 10 from the axis, well inside the wall; with an offset of -20 it reaches 60, past it.
+        General.StartUp()                   ' the refusal's message is in the language file
+        Dim Op As New xOpen(114.3, 5, PI / 2, 500, 30)
+        Op.SetRectangleForOpen(0, 30, 40, 20)
+        Using Answers As New MessageAnswer(Windows.Forms.DialogResult.OK)
+            Assert.NotEmpty(CType(Op.OutPutLines(1)(0), ArrayList))
+            Assert.Empty(Answers.Titles)
+            Op.OffsetDis = -20
+            Assert.Empty(CType(Op.OutPutLines(1)(0), ArrayList))
+            Assert.Single(Answers.Titles)
+        End Using
+    End Sub
 End Class

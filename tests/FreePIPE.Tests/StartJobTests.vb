@@ -84,6 +84,28 @@ Public Class StartJobTests
     End Sub
 
     <Fact>
+    Public Sub Materials_SavedFromTheGridWithANumberCleared_KeepTheStoredList()
+        Dim Shipped As String = File.ReadAllText(DataFile("Materials.txt"))
+        General.StartUp()
+        Dim Edit As New EditMaterials
+        ' The conversion message is answered, and so is the save question on closing (No).
+        Using Answers As New MessageAnswer(DialogResult.No)
+            Try
+                Edit.Show()
+                Edit.MaterialsView.Rows(0).Cells(3).Value = DBNull.Value     ' the density
+                Edit.SaveToolStripMenuItem.PerformClick()
+                Assert.Single(Answers.Titles)
+                Assert.Equal("Q235-A", CType(General.Materails(0), xMaterial).Name)
+                Assert.Equal(Shipped, File.ReadAllText(DataFile("Materials.txt")))
+            Finally
+                Edit.Close()
+                File.WriteAllText(DataFile("Materials.txt"), Shipped)
+                General.LoadMaterails("")
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Operators_SavedAndLoaded_KeepEveryField()
         Dim Kept As ArrayList = General.Persons
         Dim FileName As String = Path.GetTempFileName()
