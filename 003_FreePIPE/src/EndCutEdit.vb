@@ -35,9 +35,9 @@ Public Class EndCutEdit
         Rotation.Items.Clear()
         ' 11.25 is exact in binary, so the Double loop reaches 360 exactly and adds 33 entries.
         For d = 0 To 360 Step 11.25
-            Rotation.Items.Add(d.ToString(System.Globalization.CultureInfo.InvariantCulture))
+            Rotation.Items.Add(d.ToString)
         Next
-        Rotation.Text = Math.Round(Rtoa(NowShape.Rotation), 5).ToString(System.Globalization.CultureInfo.InvariantCulture)
+        Rotation.Text = Math.Round(Rtoa(NowShape.Rotation), 5).ToString
         '
         Angle.Items.Clear()
         For d = 0 To 75 Step 5

@@ -32,15 +32,15 @@ Public Class MitreEdit
         RadiusRate.Items.Clear()
         ' 0.25 is exact in binary, so the loop reaches 5 and gives 17 entries.
         For i As Double = 1 To 5 Step 0.25
-            RadiusRate.Items.Add(i.ToString(System.Globalization.CultureInfo.InvariantCulture))
+            RadiusRate.Items.Add(i.ToString)
         Next
-        RadiusRate.Text = NowMitre.RadiusRate.ToString(System.Globalization.CultureInfo.InvariantCulture)
+        RadiusRate.Text = NowMitre.RadiusRate.ToString
 
         AllAngle.Items.Clear()
         For i As Double = 15 To 180 Step 5
-            AllAngle.Items.Add(i.ToString(System.Globalization.CultureInfo.InvariantCulture))
+            AllAngle.Items.Add(i.ToString)
         Next
-        AllAngle.Text = Math.Round(Rtoa(NowMitre.AllAngle), 3).ToString(System.Globalization.CultureInfo.InvariantCulture)
+        AllAngle.Text = Math.Round(Rtoa(NowMitre.AllAngle), 3).ToString
 
         NodeQty.Items.Clear()
         For i As Integer = 2 To 10
@@ -53,11 +53,11 @@ Public Class MitreEdit
         ' This gives 81 entries per list, from 0 to 200. 2.5 is exact in binary, so 200 is
         ' reached.
         For i As Double = 0 To 200 Step 2.5
-            StartLength.Items.Add(i.ToString(System.Globalization.CultureInfo.InvariantCulture))
-            EndLength.Items.Add(i.ToString(System.Globalization.CultureInfo.InvariantCulture))
+            StartLength.Items.Add(i.ToString)
+            EndLength.Items.Add(i.ToString)
         Next
-        StartLength.Text = NowMitre.StartLength.ToString(System.Globalization.CultureInfo.InvariantCulture)
-        EndLength.Text = NowMitre.EndLength.ToString(System.Globalization.CultureInfo.InvariantCulture)
+        StartLength.Text = NowMitre.StartLength.ToString
+        EndLength.Text = NowMitre.EndLength.ToString
 
         Me.Note.Text = NowMitre.Note
 
@@ -117,7 +117,7 @@ Public Class MitreEdit
         Me.NowMitre.RadiusRate = Val(Me.RadiusRate.Text)
         ' If NowMitre kept a value other than the one typed, the box is rewritten to show the kept
         ' value.
-        If (Val(Me.RadiusRate.Text) <> Me.NowMitre.RadiusRate) Then Me.RadiusRate.Text = Me.NowMitre.RadiusRate.ToString(System.Globalization.CultureInfo.InvariantCulture)
+        If (Val(Me.RadiusRate.Text) <> Me.NowMitre.RadiusRate) Then Me.RadiusRate.Text = Me.NowMitre.RadiusRate.ToString
         DrawAll()
     End Sub
 
@@ -133,7 +133,7 @@ Public Class MitreEdit
         Me.NowMitre.AllAngle = General.Ator(Val(Me.AllAngle.Text))
         ' This is the same check as for RadiusRate, compared in the Ator form. The box shows Rtoa
         ' of the kept value rounded to 3 places.
-        If (General.Ator(Val(Me.AllAngle.Text)) <> Me.NowMitre.AllAngle) Then Me.AllAngle.Text = Math.Round(General.Rtoa(Me.NowMitre.AllAngle), 3).ToString(System.Globalization.CultureInfo.InvariantCulture)
+        If (General.Ator(Val(Me.AllAngle.Text)) <> Me.NowMitre.AllAngle) Then Me.AllAngle.Text = Math.Round(General.Rtoa(Me.NowMitre.AllAngle), 3).ToString
         DrawAll()
     End Sub
 

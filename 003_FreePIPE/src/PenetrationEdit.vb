@@ -46,7 +46,7 @@ Public Class PenetrationEdit
         Next
         ' The value is rounded to 5 decimals for display. Rotation_LostFocus parses this text back
         ' through General.Ator, so leaving the field stores the rounded value.
-        Rotation.Text = Math.Round(Rtoa(NowShape.Rotation), 5).ToString(System.Globalization.CultureInfo.InvariantCulture)
+        Rotation.Text = Math.Round(Rtoa(NowShape.Rotation), 5).ToString
 
 
         Angle.Items.Clear()

@@ -48,12 +48,11 @@ Public Class SitEdit
         d = 0
         ' 11.25 is exact in binary, so 360 is reached exactly. This gives 33 entries, 0 to 360.
         While (d <= 360)
-            Me.Rotation.Items.Add(d.ToString(Globalization.CultureInfo.InvariantCulture))
+            Me.Rotation.Items.Add(d.ToString)
             d = d + 11.25
         End While
-        ' Shown unrounded with a '.' separator, so the text Rotation_LostFocus writes back keeps
-        ' the stored value.
-        Me.Rotation.Text = Rtoa(NowShape.Rotation).ToString(Globalization.CultureInfo.InvariantCulture)
+        ' Shown unrounded, so the text Rotation_LostFocus writes back keeps the stored value.
+        Me.Rotation.Text = Rtoa(NowShape.Rotation).ToString
 
         Me.Angle.Items.Clear()
         i1 = 0
@@ -68,10 +67,10 @@ Public Class SitEdit
         ' Goes up to half the branch OD. For 114.3 that is 0 to 57 in steps of 0.5, which is 115
         ' entries.
         While (d <= NowShape.OutDiameter / 2)
-            Me.Offset.Items.Add(d.ToString(Globalization.CultureInfo.InvariantCulture))
+            Me.Offset.Items.Add(d.ToString)
             d = d + 0.5
         End While
-        Me.Offset.Text = NowShape.OffsetDis.ToString(Globalization.CultureInfo.InvariantCulture)
+        Me.Offset.Text = NowShape.OffsetDis.ToString
 
         ' The order of these items must match both Select Case blocks: index 0 is Cutin, 1 is Sit,
         ' 2 is Penetration. Setting SelectedIndex here also fires CutType_SelectedIndexChanged.

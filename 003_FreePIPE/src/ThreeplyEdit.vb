@@ -40,8 +40,8 @@ Public Class ThreeplyEdit
         For d = 0 To 2 * 180 Step 11.25
             Rotation.Items.Add(d.ToString)
         Next
-        ' Shown in full degrees with "." as the decimal point, so a stored 11.25 appears as 11.25.
-        Rotation.Text = Rtoa(NowShape.Rotation).ToString(System.Globalization.CultureInfo.InvariantCulture)
+        ' Shown in full degrees, so a stored 11.25 appears as 11.25.
+        Rotation.Text = Rtoa(NowShape.Rotation).ToString
 
         '计算角度
         Angle.Items.Clear()

@@ -41,7 +41,7 @@ Public Class TrevetEdit
         Next
         ' Fractional degrees are kept, so a rotation of 33.75 shows as "33.75", and leaving the
         ' box stores that value back.
-        Rotation.Text = Rtoa(NowShape.Rotation).ToString(Globalization.CultureInfo.InvariantCulture)
+        Rotation.Text = Rtoa(NowShape.Rotation).ToString
 
         Angle.Items.Clear()
         ' 0 to 75 by 5 gives 16 entries. Angle1 and Angle2 use the same list.

@@ -93,15 +93,15 @@ Public Class xBevel
         Strs.Add("BEVEL_TYPE:" & _Type.ToString())
         Strs.Add("NOTE:" & Note)
         Strs.Add("START_DYNAMIC_BEVEL")
-        Strs.Add("DYNAMIC_BEVEL:" & _D_Bevel.ToString(Globalization.CultureInfo.InvariantCulture))
+        Strs.Add("DYNAMIC_BEVEL:" & _D_Bevel.ToString)
         Strs.Add("END_DYNAMIC_BEVEL")
         Strs.Add("START_DYNAMIC_BEVEL_8P")
         For i = 0 To 7
-            Strs.Add("DYNAMIC_BEVEL_" & i + 1 & "P:" & _Bevels(i).ToString(Globalization.CultureInfo.InvariantCulture))
+            Strs.Add("DYNAMIC_BEVEL_" & i + 1 & "P:" & _Bevels(i).ToString)
         Next
         Strs.Add("END_DYNAMIC_BEVEL_8P")
         Strs.Add("START_FIXATION_BEVEL")
-        Strs.Add("FIXATION_BEVEL:" & _F_Bevel.ToString(Globalization.CultureInfo.InvariantCulture))
+        Strs.Add("FIXATION_BEVEL:" & _F_Bevel.ToString)
         Strs.Add("END_FIXATION_BEVEL")
         Strs.Add("END_BEVEL")
         Return Strs

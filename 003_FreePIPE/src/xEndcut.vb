@@ -1,5 +1,4 @@
 Imports System.Math
-Imports System.Globalization
 
 Partial Public Class xEndcut
     Inherits xPipeShape
@@ -82,13 +81,13 @@ Partial Public Class xEndcut
         Dim Strs As New ArrayList
         Strs.Add("START_ENDCUT")
         Strs.Add("SHAPE_TYPE:" & Me._Type.ToString)
-        Strs.Add("OUTDIAMETER:" & OutDiameter.ToString(CultureInfo.InvariantCulture))
-        Strs.Add("THICKNESS:" & Thickness.ToString(CultureInfo.InvariantCulture))
-        Strs.Add("ROTATION:" & Rotation.ToString(CultureInfo.InvariantCulture))
-        Strs.Add("DISTANCE_FROM_SP:" & DisWithStart.ToString(CultureInfo.InvariantCulture))
+        Strs.Add("OUTDIAMETER:" & OutDiameter.ToString)
+        Strs.Add("THICKNESS:" & Thickness.ToString)
+        Strs.Add("ROTATION:" & Rotation.ToString)
+        Strs.Add("DISTANCE_FROM_SP:" & DisWithStart.ToString)
         ' Stored in radians. FromStrings reads it back through the Ang setter, so the ±89° limit
         ' applies on load.
-        Strs.Add("ANGLE:" & _Ang.ToString(CultureInfo.InvariantCulture))
+        Strs.Add("ANGLE:" & _Ang)
 
         Strs.Add("NOTE:" & Note)
 

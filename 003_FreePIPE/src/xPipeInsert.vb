@@ -217,8 +217,8 @@ Public Class xPipeInsert
         Dim s As New ArrayList
         s.Add("START_PIPE_INSERT")
         s.Add("PIPENAME:" & _BasePipe.Name)
-        s.Add("ROTATION:" & Me._Rotation.ToString(System.Globalization.CultureInfo.InvariantCulture))
-        s.Add("DISTANCE:" & Me._DisWithSP.ToString(System.Globalization.CultureInfo.InvariantCulture))
+        s.Add("ROTATION:" & Me._Rotation.ToString)
+        s.Add("DISTANCE:" & Me._DisWithSP.ToString)
         s.Add("REVERSE:" & Me.IsReverseWithStr)
         If WithPipe Then
             ' Embeds the pipe's own lines so FromStrings can rebuild it without a separate pipe
