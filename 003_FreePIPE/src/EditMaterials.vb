@@ -196,7 +196,6 @@ Public Class EditMaterials
         Me.MaterialsView.EndEdit()
         Dim newList As ArrayList = TableToList()
         If newList Is Nothing Then Return
-        General.Materails = New ArrayList
         General.Materails = newList
         General.SaveMaterails("")
     End Sub

@@ -196,7 +196,6 @@ Public Class PersonEdit
         PersonsView.EndEdit()
         Dim NewList As ArrayList = TableToList()
         If NewList Is Nothing Then Exit Sub
-        Persons = New ArrayList
         Persons = NewList
 
         SavePersons("")
@@ -214,7 +213,6 @@ Public Class PersonEdit
         PersonsView.EndEdit()
         Dim NewList As ArrayList = TableToList()
         If NewList Is Nothing Then Exit Sub
-        Persons = New ArrayList
         Persons = NewList
 
         SavePersons("")
