@@ -43,10 +43,7 @@ Public Class xPipeMaterial
         Note = Npm.Note
         _Pipes.Clear()
         For Each pp1 As xPipeInsert In Npm.Pipes
-            Dim Npi As New xPipeInsert
-            Npi.FromStrings(pp1.ToStrings(False))
-            Npi.BasePipe = pp1.BasePipe
-            _Pipes.Add(Npi)
+            _Pipes.Add(New xPipeInsert With {.BasePipe = pp1.BasePipe, .Rotation = pp1.Rotation, .DisWithSP = pp1.DisWithSP, .IsReverse = pp1.IsReverse})
         Next
     End Sub
 
