@@ -111,7 +111,7 @@ Public Module Graphic
         Lp1 = New xPoint((Sp.X + Dp.X) / 2, (Sp.Y + Dp.Y) / 2, 0)
         Lp2 = Lp1.Polar(Sp.GetAngle(Dp) + Math.PI / 2, 10)
 
-        Cp = Graphic.Inters(Dp, Mp, Lp1, Lp2, True)
+        Cp = Graphic.Inters(Dp, Mp, Lp1, Lp2, False)
         Return Cp
     End Function
     ''' <summary>
@@ -775,7 +775,8 @@ Public Module Graphic
                 ' Horizontal edges are parallel to the ray and skipped.
                 If pt1.Y = pt2.Y Then GoTo suite
                 If Ap.Y < Math.Min(pt1.Y, pt2.Y) Then GoTo suite
-                If Ap.Y > Math.Max(pt1.Y, pt2.Y) Then GoTo suite
+                ' An edge's upper end is left out, so a vertex level with Ap counts once.
+                If Ap.Y >= Math.Max(pt1.Y, pt2.Y) Then GoTo suite
                 ' This is the x where the edge crosses Ap's height; only crossings strictly right
                 ' of Ap count. The closed square (0,0),(2,0),(2,2),(0,2),(0,0) with Ap (1,1) gets
                 ' one hit, so inside.

@@ -103,6 +103,7 @@ Public Class xFlower
     Overloads Sub FromStrings(ByVal Strs As ArrayList)
         Dim IsWork As String = ""
         Dim Slist As New ArrayList
+        _Shapes = New ArrayList
         For Each Str As String In Strs
             ' The START_ and END_ markers switch between collecting lines for a nested object and
             ' reading key:value lines.
@@ -124,8 +125,8 @@ Public Class xFlower
                     Slist.Add(Str)
                     IsWork = ""
                     pLine.FromStrings(Slist)
-                    ' Loaded polylines are appended to any already in _Shapes, including the
-                    ' default circle added by New.
+                    ' The loaded polylines replace those in _Shapes, such as the default circle
+                    ' added by New.
                     _Shapes.Add(pLine)
                 Case ""
                 Case Else
@@ -211,7 +212,7 @@ Public Class xFlower
         Dim Ols As ArrayList
         Dim Ils As New ArrayList
         Dim RotTemDis As Double = 0
-        ' Any exception ends the work, and the lists gathered so far are returned.
+        ' Any exception ends the work and gives no lines, rather than some of the outlines.
         Try
             '这个需要使用系统来定，在一体机中就要@ = 180，但是在这个与回转台的系统中，就需要旋转角度，保证雨脊线在0角上
             If Rotation <> Math.PI Then RotTemDis = Math.PI - Rotation
@@ -363,7 +364,7 @@ Public Class xFlower
                 Next x
             End If
         Catch ex As Exception
-
+            Lss.Clear()
         End Try
         Return Lss
     End Function

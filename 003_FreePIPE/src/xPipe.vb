@@ -277,16 +277,15 @@ Public Class xPipe
     End Property
     Public ReadOnly Property Volumn() As Double
         Get
-            ' Uses the field _Length, which holds the value from the last set or last read of
-            ' Length.
-            Return Area() * _Length
+            ' Reads Length, so a pipe read from a file measures between its end cuts.
+            Return Area() * Length
         End Get
     End Property
 
     Public ReadOnly Property Weight() As Double
         Get
-            ' The factor is the fixed 7.85, whatever Material holds.
-            Return Volumn() * 7.85    'Kg
+            ' mm³ times the material's density in g/cm³ gives mg, so 10^6 of them make a kg.
+            Return Volumn() * _Material.Density / 1000000    'Kg
         End Get
     End Property
     Public Function ToString() As String
@@ -640,9 +639,7 @@ Public Class xPipe
                 Case "END_FLOWER"
                     SA1.Add(S)
                     LastKey = ""
-                    ' FromStrings appends its outlines, so the default circle is dropped first.
                     Dim FL As New xFlower(114.3, 5, Math.PI / 2, 200)
-                    FL.Shapes = New ArrayList
                     FL.FromStrings(SA1)
                     _Shapes.Add(FL)
                 Case Else

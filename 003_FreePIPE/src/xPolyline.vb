@@ -199,7 +199,7 @@ Public Class xPolyline
         End Set
     End Property
     ''' <summary>
-    ''' Shortest distance from Ap to any piece. BreakToArcsAndLines only splits polylines of three
+    ''' Shortest distance from Ap to any piece. BreakToArcsAndLines only splits polylines of two
     ''' or more points, so with fewer this returns 1e200. An exception ends it with whatever value
     ''' was set so far (0 if none).
     ''' </summary>
@@ -241,7 +241,7 @@ Public Class xPolyline
 
     ''' <summary>
     ''' Nearest point on the path to Ap, chosen among each piece's GetPtoMePer result. With no
-    ''' pieces (fewer than three points) it stays (0,0,0).
+    ''' pieces (fewer than two points) it stays (0,0,0).
     ''' </summary>
     Public Function GetPtoMePer(ByVal Ap As xPoint) As xPoint
         Dim TmpArr As New ArrayList
@@ -510,7 +510,7 @@ Public Class xPolyline
         Dim Tmpa As New ArrayList
         AddaPolylinetoMe = False
         Try
-            If Closed = False And InPolyline.ReConfirmClosed = False Then
+            If (_Points.Count = 0 OrElse Closed = False) And InPolyline.ReConfirmClosed = False Then
                 If _Points.Count > 0 Then
                     If EndPoint.Distance(InPolyline.StartPoint) <= MySet.MaxJoinClearance Then
                         ' Surplus bulges (more than points − 1) are removed so the appended bulges
@@ -905,12 +905,12 @@ Public Class xPolyline
         End Try
     End Sub
     ''' <summary>
-    ''' Flattens at fineness 5 and reverses only when B differs from Isconterclockwise's result for
-    ''' that flattened path.
+    ''' Flattens at fineness 5 and reverses only when the flattened path runs the other way: when it
+    ''' is counterclockwise and B asks for clockwise, or clockwise and B asks for counterclockwise.
     ''' </summary>
     Public Sub SetClockwise(ByVal B As Boolean)
         Dim Tmpa As ArrayList = GetMZX(5)
-        If B Xor Isconterclockwise(Tmpa) Then
+        If B = Isconterclockwise(Tmpa) Then
             SetFX()
         End If
     End Sub
@@ -1219,13 +1219,13 @@ Public Class xPolyline
     End Sub
     ''' <summary>
     ''' Splits the path into xLine and xArc pieces on this layer, stored in _SplitList and also
-    ''' returned. Only polylines with three or more points are split. Missing bulges are padded with
+    ''' returned. Only polylines with two or more points are split. Missing bulges are padded with
     ''' 0 in _Bulges itself. Zero-length segments are left out, so piece indices need not match
     ''' segment indices.
     ''' </summary>
     Public Function BreakToArcsAndLines() As ArrayList
         _SplitList = New ArrayList
-        If _Points.Count > 2 Then
+        If _Points.Count > 1 Then
             If _Bulges.Count < _Points.Count - 1 Then
                 For i As Long = _Bulges.Count To _Points.Count - 2
                     _Bulges.Add(0.0)
@@ -1252,7 +1252,7 @@ Public Class xPolyline
     End Function
     ''' <summary>
     ''' Crossings of the segment Sp–Ep with each piece. A line piece's result is kept unless both of
-    ''' its coordinates are at −1e200. The result is empty when there are fewer than three points.
+    ''' its coordinates are at −1e200. The result is empty when there are fewer than two points.
     ''' </summary>
     Public Function Insetbyline(ByVal Sp As xPoint, ByVal Ep As xPoint) As ArrayList
         Dim TmpInters As New ArrayList
@@ -1643,7 +1643,7 @@ Public Class xPolyline
                     SpEpBulToOffset(ps(0), ps(1), bs(0), Dis)
                 Else
                     Tmparc = SpandEptoArc(New xPoint(CType(Points(0), xPoint)), New xPoint(CType(Points(1), xPoint)), Bulges(0))
-                    If Tmparc.R > Dis Then
+                    If Tmparc.R > -Dis Then
                         ReDim ps(0 To 1)
                         ReDim bs(0 To 0)
 
@@ -1669,7 +1669,7 @@ Public Class xPolyline
                                        ps, bs, Dis)
                     Else
                         Tmparc = SpandEptoArc(New xPoint(CType(Points(j), xPoint)), New xPoint(CType(Points(j + 1), xPoint)), Bulges(j))
-                        If Tmparc.R > Dis Then
+                        If Tmparc.R > -Dis Then
                             ReDim TmpPS(0 To 1)
                             TmpPS(0) = Points(j)
                             TmpPS(1) = Points(j + 1)

@@ -80,6 +80,24 @@ Public Class PipeJobTests
     End Function
 
     <Fact>
+    Public Sub Pipe_OpenedFromAFile_WeighsItsLengthAtItsMaterialsDensity()
+        ' 2 m of 114.3 x 5 aluminium at 2.66 g/cm³: π·546.5 mm² · 2000 mm · 2.66·10⁻⁶ kg/mm³.
+        Dim Kept As ArrayList = General.Materails
+        Dim FileName As String = IO.Path.GetTempFileName()
+        Try
+            General.Materails = New ArrayList From {New xMaterial("AlMg3", "5754", 2.66, CutStyle.All, 80, 190, "")}
+            Dim Pp As New xPipe("W", 1, 114.3, 5, 2000, "AlMg3")
+            Pp.SaveMe(FileName)
+            Dim Back As New xPipe()
+            Back.ReadMe(FileName)
+            Assert.Equal(PI * 546.5 * 2000 * 0.00000266, Back.Weight, 9)
+        Finally
+            General.Materails = Kept
+            IO.File.Delete(FileName)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub PipeWindow_KeepsTheOperatorAndTheNote_InTheSavedFileAndInThePipeGcodeGets()
         General.StartUp()
         Dim Pd As New PipeDialog
@@ -156,8 +174,10 @@ Public Class PipeJobTests
     <Fact>
     Public Sub AddaPolylinetoMe_JoinsPiecesInAnyDirection_GetAreaOfTheJoinedOutline()
         ' The D outline an opening DXF gives: a 40 x 30 box, a half circle R15 on the right and
-        ' a point 10 out on the left, in pieces, one of them drawn backwards.
-        Dim Pl As xPolyline = New xLine(-20, -15, 20, -15).ToPolyline
+        ' a point 10 out on the left, in pieces, one of them drawn backwards. The first piece is
+        ' joined into an empty polyline.
+        Dim Pl As New xPolyline
+        Assert.True(Pl.AddaPolylinetoMe(New xLine(-20, -15, 20, -15).ToPolyline))
         Assert.True(Pl.AddaPolylinetoMe(New xArc(20, 0, 15, -PI / 2, PI / 2).ToPolyline))
         Assert.False(Pl.AddaPolylinetoMe(New xLine(50, 50, 60, 60).ToPolyline))     ' touches no end
         Assert.True(Pl.AddaPolylinetoMe(New xLine(-20, 15, 20, 15).ToPolyline))     ' end to end
@@ -168,6 +188,37 @@ Public Class PipeJobTests
         ' Box and point 1200 + 150; the half circle is flattened to chords straying at most
         ' 0.25 from it: Int(π / (2·acos(14.75/15))) = 8 chords of π/8.
         Assert.Equal(1350 + 8 * 15 * 15 / 2 * Sin(PI / 8), Pl.GetArea(), 9)
+    End Sub
+
+    <Fact>
+    Public Sub Offset_ToTheSideOfAnArcsCentre_LeavesOutAnArcNarrowerThanTheOffset()
+        ' Quarter arcs of R2 turning left, offset 5 to the left (Dis -5), would turn inside out, so
+        ' the lines either side of the arc meet instead; a first arc is left out in the same way.
+        Dim Middle As New xPolyline(New ArrayList From {P(0, 0), P(10, 0), P(12, 2), P(12, 12)}, New ArrayList From {0.0, 0.414214, 0.0})
+        Dim First As New xPolyline(New ArrayList From {P(0, 0), P(2, 2), P(2, 12)}, New ArrayList From {0.414214, 0.0})
+        For Each Case1 In {(Middle, {(0.0, 5.0), (7.0, 5.0), (7.0, 12.0)}), (First, {(-3.0, 2.0), (-3.0, 12.0)})}
+            Assert.Equal(Case1.Item2, Case1.Item1.Offset(-5).Points.Cast(Of xPoint).Select(Function(q) (Math.Round(q.X, 3), Math.Round(q.Y, 3))))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub Polyline_OfOneLine_IsMeasuredAsTheLine()
+        Assert.Equal(3, New xLine(0, 0, 10, 0).ToPolyline.GetPtoMeDis(P(5, 3)), 9)
+    End Sub
+
+    <Fact>
+    Public Sub ApInDbx_PointLevelWithAVertexOnItsRight_IsInside()
+        ' The ray from (1,0) passes the diamond's vertex (4,0), where two edges meet.
+        Dim Diamond As New ArrayList From {P(0, 0), P(2, -2), P(4, 0), P(2, 2), P(0, 0)}
+        Assert.True(Graphic.ApInDbx(P(1, 0), Diamond))
+    End Sub
+
+    <Fact>
+    Public Sub PPAndTdToCp_ArcUnderAHalfCircle_HasItsCentreBeyondTheChord()
+        ' Bulge 0.5 on a chord of 10: the arc's midpoint lies 2.5 below the chord, R = (5² + 2.5²) /
+        ' (2 · 2.5) = 6.25, so the centre lies 3.75 above the chord's midpoint.
+        Dim Cp As xPoint = Graphic.PPAndTdToCp(P(0, 0), P(10, 0), 0.5)
+        Assert.Equal({5.0, 3.75}, {Math.Round(Cp.X, 9), Math.Round(Cp.Y, 9)})
     End Sub
 
     <Fact>

@@ -130,6 +130,7 @@ Public Class ShapeModelTests
         General.StartUp()                   ' the refusal's message is in the language file
         Dim Op As New xOpen(114.3, 5, PI / 2, 500, 30)
         Op.SetRectangleForOpen(0, 30, 40, 20)
+        Assert.False(Graphic.Isconterclockwise(New ArrayList(Op.Shape.Points)))    ' kept clockwise
         Using Answers As New MessageAnswer(Windows.Forms.DialogResult.OK)
             Assert.NotEmpty(CType(Op.OutPutLines(1)(0), ArrayList))
             Assert.Empty(Answers.Titles)
